@@ -200,7 +200,7 @@ Public Class BIN_TFSPlot
             ' starts the label at (10, 490) and it reads upward.
             Call DrawString90("Level difference, dB", Font1, Br, -490, 10)
         Else
-            If InitialChoice.RenlaNor = "FrequencyIsAnAdaptive" Then
+            If InitialChoice.LORRATOChristian = "FrequencyIsAnAdaptive" Then
                 Call DrawString90("Frequency, Hz", Font1, Br, -490, 10)
 
             Else
@@ -246,7 +246,7 @@ Public Class BIN_TFSPlot
         Call DrawString("Client name :", FontXY, Br, 20, 40)
         Call DrawString(BIN_MAIN.Subject, FontXY, Br, 250, 40)
 
-        If InitialChoice.RenlaNor = "FrequencyIsAnAdaptive" Then
+        If InitialChoice.LORRATOChristian = "FrequencyIsAnAdaptive" Then
             Call DrawString("Starting frequency :", FontXY, Br, 20, 70)
             Call DrawString(BIN_MAIN.ToneFrequency & " Hz", FontXY, Br, 250, 70)
         Else
@@ -267,7 +267,7 @@ Public Class BIN_TFSPlot
             Call DrawString("Practicing session", FontTitle, Br1, 500, 40)
             Call DrawString(Convert.ToString(Math.Round(BIN_TFSFinalRes.RES(1), 1)) & " dB.", FontTitle, Br1, 750, 80)
         Else
-            If InitialChoice.RenlaNor = "FrequencyIsAnAdaptive" Then
+            If InitialChoice.LORRATOChristian = "FrequencyIsAnAdaptive" Then
                 Call DrawString("Frequency as an adaptive parameter !", FontTitle, Br1, 500, 40)
                 Call DrawString(Convert.ToString(Math.Round(BIN_TFSFinalRes.RES(1), 1)) & " Hz.", FontTitle, Br1, 750, 80)
             Else
@@ -350,7 +350,7 @@ Public Class BIN_TFSPlot
         Dim bitMap As New Bitmap(Size.Width, Size.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         Dim g2 As Graphics = Graphics.FromImage(bitMap)
         g2.CopyFromScreen(x, y, 0, 0, Size, CopyPixelOperation.SourceCopy)
-        bitMap.Save(PathAndFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        bitMap.Save(PathAndFileName.Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
         Return True
 

@@ -215,13 +215,13 @@ Partial Public Class ResponseBox
             InitialChoice.AMRate = Convert.ToDouble(TFS1.AMRateTextBox.Text)
 
 
-            If InitialChoice.ModulationType = "LINMod" Then
-                ' LINMod depth is typed as a percentage, so 50 becomes 0.5; dBMod depth is used as
+            If InitialChoice.ModulationType = "LINmod" Then
+                ' LINmod depth is typed as a percentage, so 50 becomes 0.5; dBmod depth is used as
                 ' typed.
                 InitialChoice.AMDepth = Convert.ToDouble(TFS1.AMDepthTextBox.Text) / 100.0
             End If
 
-            If InitialChoice.ModulationType = "dBMod" Then
+            If InitialChoice.ModulationType = "dBmod" Then
                 InitialChoice.AMDepth = Convert.ToDouble(TFS1.AMDepthTextBox.Text)
             End If
 

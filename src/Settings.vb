@@ -38,8 +38,8 @@ Public Class Settings
 
         For i = 0 To (DB_filenames.Length - 1)
 
-            ' Keeps only the text after the last backslash, e.g. "dir\x.mdb" gives "x.mdb".
-            aStringArray = Split(DB_filenames(i), "\", -1)
+            ' Keeps only the text after the last directory separator, e.g. "dir\x.mdb" gives "x.mdb".
+            aStringArray = Split(DB_filenames(i), Path.DirectorySeparatorChar, -1)
             Console.WriteLine(aStringArray(aStringArray.Length - 1))
             DBComboBox.Items.Add(Trim(aStringArray(aStringArray.Length - 1)))
 
