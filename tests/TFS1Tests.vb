@@ -149,6 +149,7 @@ Public Class TFS1Tests
     <Fact>
     Public Sub AmRunTakesTheDepthAsAPercentage()
         Dim Form As TFS1 = OpenTFS1()
+        Forms.InitialChoice.ModulationType = "LINmod"
         Forms.InitialChoice.AMCheckBox.Checked = True
         Try
             Form.StartButton.PerformClick()
