@@ -75,7 +75,7 @@ Partial Class Calibration
         'BackButton
         '
         Me.BackButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
-        Me.BackButton.Location = New System.Drawing.Point(296, 130)
+        Me.BackButton.Location = New System.Drawing.Point(340, 130)
         Me.BackButton.Size = New System.Drawing.Size(81, 39)
         Me.BackButton.TabIndex = 5
         Me.BackButton.Text = "Back"
@@ -86,7 +86,7 @@ Partial Class Calibration
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(389, 181)
+        Me.ClientSize = New System.Drawing.Size(440, 181)
         Me.Controls.Add(Me.BackButton)
         Me.Controls.Add(Me.VRMSLabel)
         Me.Controls.Add(Me.MeasuredVoltageTextBox)

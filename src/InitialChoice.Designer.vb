@@ -57,17 +57,17 @@ Partial Class InitialChoice
         '
         'LeftEarRadioButton
         '
-        Me.LeftEarRadioButton.AutoSize = True
         Me.LeftEarRadioButton.Location = New System.Drawing.Point(16, 20)
+        Me.LeftEarRadioButton.Size = New System.Drawing.Size(70, 22)
         Me.LeftEarRadioButton.TabIndex = 0
         Me.LeftEarRadioButton.Text = "Left"
         Me.LeftEarRadioButton.Name = "LeftEarRadioButton"
         '
         'RightEarRadioButton
         '
-        Me.RightEarRadioButton.AutoSize = True
         Me.RightEarRadioButton.Checked = True
         Me.RightEarRadioButton.Location = New System.Drawing.Point(100, 20)
+        Me.RightEarRadioButton.Size = New System.Drawing.Size(70, 22)
         Me.RightEarRadioButton.TabIndex = 1
         Me.RightEarRadioButton.TabStop = True
         Me.RightEarRadioButton.Text = "Right"

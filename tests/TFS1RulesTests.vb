@@ -85,6 +85,22 @@ Public Class TFS1RulesTests
     End Sub
 
     <Fact>
+    Public Sub PinkNoiseFallsThreeDbAnOctaveAndSitsBelowTheSignal()
+        Dim Generator As New TFS1_NoiseGeneration
+        Dim Pink() As Double = Generator.GeneratePinkNoise(40960)
+        Assert.Equal(40961, Pink.Length)
+        ' Four octaves from 250 Hz to 4 kHz: a sixteenth of the power per hertz.
+        Dim Power = Function(f As Double) Enumerable.Range(0, 20).Sum(Function(b) Amplitude(Pink, f, 1 + 2048 * b, 2048) ^ 2)
+        Dim Ratio As Double = ({200, 250, 300}.Sum(Power)) / ({3200, 4000, 4800}.Sum(Power))
+        Assert.InRange(Ratio, 8, 32)
+
+        Generator.psd(Pink, 1000, 0.1)
+        ' Its RMS over its first 1000 points is PinkNoiseLevelBellow (10) dB below the signal's.
+        Dim Head As Double = Math.Sqrt(Enumerable.Range(1, 1000).Sum(Function(i) Pink(i) ^ 2) / 1000)
+        Assert.Equal(0.1 * 10 ^ (-10 / 20), Head, 9)
+    End Sub
+
+    <Fact>
     Public Sub FmAndAmPiecesHaveTheirLevelsAndEnvelopes()
         Forms.InitialChoice.DeviationType = "CON"
         Forms.InitialChoice.FMStartingDeviation = 20

@@ -57,11 +57,18 @@ Public Class TFS1Tests
     <Fact>
     Public Sub ShiftCappedTwiceGoesOnAsFixedTrialsToTheCorrectAnswers()
         Dim Form As TFS1 = OpenTFS1()
+        Form.MaskingInOtherEar = True
         Form.StartButton.PerformClick()
+        Form.MaskingInOtherEar = False
         Dim Box As ResponseBox = Opened(Of ResponseBox)()
         For Each A As Char In "RR" + "WW" + "RWR"
             Answer(Box, A = "R"c)
         Next
+        ' The right ear is tested, and pink noise masks the left.
+        Dim Data() As Integer = Forms.ExtraFunctions.WaveRead(Path.Combine(Root, "#.wav"))
+        Dim Channel = Function(c As Integer) Enumerable.Range(0, (Data.Length - 1) \ 2).Select(Function(i) CDbl(Data(2 * i + c))).ToArray()
+        Dim Masker As Double = Forms.ExtraFunctions.RMS(Channel(1))
+        Assert.InRange(Masker / Forms.ExtraFunctions.RMS(Channel(2)), 0.05, 0.5)
         Assert.True(Form.OverTextBox.Visible)
         Assert.True(Form.Label6.Visible)
         Assert.Equal(2, Form.CorrectResponcesType2)
