@@ -77,7 +77,7 @@ Partial Class BIN_ResponseBox
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(435, 271)
+        Me.ClientSize = New System.Drawing.Size(435, 300)
         Me.Controls.Add(Me.FeedbackTextBox)
         Me.Controls.Add(Me.ResponseButton2)
         Me.Controls.Add(Me.ResponseButton1)

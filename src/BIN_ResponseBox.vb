@@ -157,6 +157,7 @@ Public Class BIN_ResponseBox
         FeedbackTextBox.Refresh()
         ExtraFunctions.pause(300)
         FeedbackTextBox.Text = ""
+        FeedbackTextBox.Refresh()
         BIN_MAIN.DEV1(BIN_MAIN.TrialNumber) = If(Correct, 1.0, 0.0)
 
         If BIN_MAIN.ExperimentType = 2 Then

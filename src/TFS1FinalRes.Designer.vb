@@ -72,7 +72,7 @@ Partial Class TFS1FinalRes
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(384, 142)
+        Me.ClientSize = New System.Drawing.Size(384, 160)
         Me.Controls.Add(Me.QUITButton)
         Me.Controls.Add(Me.BackToTFS1Button)
         Me.Controls.Add(Me.SDTextBox)

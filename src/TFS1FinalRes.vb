@@ -24,6 +24,7 @@ Public Class TFS1FinalRes
         Else
             ThresholdTextBox.Text = "Correct answers = " + Convert.ToString(TFS1.CorrectResponcesType2) + " out of " + Convert.ToString(TFS1.TotalTrialNumberType2)
             SDTextBox.Visible = False
+            InitialChoice.CorectResposesType2_temp = TFS1.CorrectResponcesType2
         End If
 
     End Sub

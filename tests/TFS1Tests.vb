@@ -74,6 +74,15 @@ Public Class TFS1Tests
         Assert.Equal(2, Form.CorrectResponcesType2)
         Assert.Equal("Correct answers = 2 out of 3", Opened(Of TFS1FinalRes)().ThresholdTextBox.Text)
         Opened(Of TFS1FinalRes)().BackToTFS1Button.PerformClick()
+
+        ' GC2 of the next run shows the count kept from this one.
+        Form.StartButton.PerformClick()
+        Box = Opened(Of ResponseBox)()
+        ' The button shows only with three command-line arguments.
+        Box.GCButton2.Visible = True
+        Box.GCButton2.PerformClick()
+        Assert.Equal("Correct answers = 2 out of 3", Opened(Of TFS1FinalRes)().ThresholdTextBox.Text)
+        Opened(Of TFS1FinalRes)().BackToTFS1Button.PerformClick()
     End Sub
 
     <Fact>
@@ -107,19 +116,6 @@ Public Class TFS1Tests
         Assert.Equal("CORRECT", Box.FeedbackTextBox.Text)
         Assert.Equal(3, Form.TrialNumber)
         Box.BreakButton.PerformClick()
-    End Sub
-
-    <Fact>
-    Public Sub GC2ShowsTheStoredCorrectAnswers()
-        Dim Form As TFS1 = OpenTFS1()
-        Forms.InitialChoice.CorectResposesType2_temp = 7
-        Form.StartButton.PerformClick()
-        Dim Box As ResponseBox = Opened(Of ResponseBox)()
-        ' The button shows only with three command-line arguments.
-        Box.GCButton2.Visible = True
-        Box.GCButton2.PerformClick()
-        Assert.Equal("Correct answers = 7 out of 3", Opened(Of TFS1FinalRes)().ThresholdTextBox.Text)
-        Opened(Of TFS1FinalRes)().BackToTFS1Button.PerformClick()
     End Sub
 
     <Fact>
