@@ -7,7 +7,6 @@ Imports System.IO
 Namespace Global.Microsoft.DirectX.DirectSound
 
     Public Enum CooperativeLevel
-        Normal = 1
         Priority = 2
     End Enum
 
