@@ -155,6 +155,7 @@ Public Class BIN_ResponseBox
         Dim Correct As Boolean = Response = SignalInterval
         If Correct Then FeedbackTextBox.Text = "CORRECT" Else FeedbackTextBox.Text = "INCORRECT"
         FeedbackTextBox.Refresh()
+        Application.DoEvents()
         ExtraFunctions.pause(300)
         FeedbackTextBox.Text = ""
         FeedbackTextBox.Refresh()
