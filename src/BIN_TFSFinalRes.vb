@@ -200,7 +200,7 @@ Public Class BIN_TFSFinalRes
 
 
         If InitialChoice.LORRATOChristian = "FrequencyIsAnAdaptive" Then
-            JPEG_Name_INFO = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
+            JPEG_Name_INFO = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
             TextBox1.ReadOnly = False
             TextBox1.Text = "...\Adaptive_Frequency_OUT_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
             ' The absolute path of the saved report is stored on the main form, for use after this
@@ -210,7 +210,7 @@ Public Class BIN_TFSFinalRes
 
         Else
 
-            JPEG_Name_INFO = "...\OUT_LF_data\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
+            JPEG_Name_INFO = "...\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
 
             '
             '
@@ -258,7 +258,7 @@ Public Class BIN_TFSFinalRes
         For reversals_count = 1 To 2
             For tt_count = 1 To 4
                 answer = System.Convert.ToString(Math.Round(BIN_MAIN.Turnpoints(tt_count + 4 * (reversals_count - 1)), 3))
-                resultsIN(11 + reversals_count) = resultsIN(11 + reversals_count) + System.String.Format("{0:16}", answer) + "     "
+                resultsIN(11 + reversals_count) = resultsIN(11 + reversals_count) + System.String.Format("{0,16}", answer) + "     "
             Next tt_count
         Next reversals_count
 
@@ -356,8 +356,8 @@ Public Class BIN_TFSFinalRes
         '
         '
         ' NAME OF OUTPUT FILE in the TFS FINAL results window BOX
-        TextBox1.Text = "...\TFS1\out_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
-        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDir + "\TFS1\out_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
+        TextBox1.Text = "...\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
+        BIN_MAIN.BIN_Nazwa_Type2 = InitialChoice.ApplicationRootDir + "\OUT_LF_data\" + BIN_MAIN.Subject + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
 
         '************************ INFORMATION BOX ****************************
 

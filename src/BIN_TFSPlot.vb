@@ -282,6 +282,13 @@ Public Class BIN_TFSPlot
         System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir) 'back to this default dir
         Application.DoEvents()
 
+        Font.Dispose()
+        Font1.Dispose()
+        FontXY.Dispose()
+        FontTitle.Dispose()
+        Br.Dispose()
+        Br1.Dispose()
+
     End Sub
 
     ''' <summary>
@@ -322,6 +329,8 @@ Public Class BIN_TFSPlot
         Dim StringStyle As New StringFormat
         g.DrawString(xxx, Font, Br, x, y, StringStyle)
         g.Dispose()
+        drawBrush.Dispose()
+        StringStyle.Dispose()
 
     End Sub
 
@@ -335,6 +344,8 @@ Public Class BIN_TFSPlot
         g.RotateTransform(-90)
         g.DrawString(xxx, Font, Br, x, y, StringStyle)
         g.Dispose()
+        drawBrush.Dispose()
+        StringStyle.Dispose()
 
     End Sub
 
@@ -351,6 +362,9 @@ Public Class BIN_TFSPlot
         Dim g2 As Graphics = Graphics.FromImage(bitMap)
         g2.CopyFromScreen(x, y, 0, 0, Size, CopyPixelOperation.SourceCopy)
         bitMap.Save(PathAndFileName.Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+        g2.Dispose()
+        bitMap.Dispose()
+        g.Dispose()
 
         Return True
 

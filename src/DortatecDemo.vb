@@ -80,6 +80,7 @@ Public Class DortatecDemo
                 signalNull(j) = Nothing
             Next
 
+            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
             ' Only resolutions of 16 and 24 write a new file; for any other value the player loads
             ' whatever #.wav is already on disk.
             If InitialChoice.SoundCardResolution = 16 Then
@@ -115,10 +116,6 @@ Public Class DortatecDemo
                 .ControlPan = True
             End With
 
-            ' The load below looks for #.wav in ApplicationRootDir, while the save above used
-            ' whichever directory was current at that point.
-            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
-
             SignalBuffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(WaveFile, bufferDescription, SoundDevice)
             SignalBuffer.SetCurrentPosition(1)
             If Not (SignalBuffer Is Nothing) Then
@@ -131,6 +128,7 @@ Public Class DortatecDemo
                 Me.Enabled = False
             End While
             Me.Enabled = True
+            SignalBuffer.Dispose()
         End If
 
         ' Same layout as the sinusoidal branch; only the tone generator differs.
@@ -169,6 +167,7 @@ Public Class DortatecDemo
                 signalNull(j) = Nothing
             Next
 
+            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
             If InitialChoice.SoundCardResolution = 16 Then
                 If InitialChoice.Ear = "L" Or InitialChoice.Ear = "l" Then
                     ExtraFunctions.SaveSignalToWaveFile(signal, signalNull, "#.wav", InitialChoice.SamplingRate, "B")
@@ -199,8 +198,6 @@ Public Class DortatecDemo
                 .ControlPan = True
             End With
 
-            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
-
             SignalBuffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(WaveFile, bufferDescription, SoundDevice)
             SignalBuffer.SetCurrentPosition(1)
             If Not (SignalBuffer Is Nothing) Then
@@ -210,6 +207,7 @@ Public Class DortatecDemo
                 Me.Enabled = False
             End While
             Me.Enabled = True
+            SignalBuffer.Dispose()
         End If
     End Sub
 
@@ -259,6 +257,7 @@ Public Class DortatecDemo
                 signalNull(j) = Nothing
             Next
 
+            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
             If InitialChoice.SoundCardResolution = 16 Then
                 If InitialChoice.Ear = "L" Or InitialChoice.Ear = "l" Then
                     ExtraFunctions.SaveSignalToWaveFile(signal, signalNull, "#.wav", InitialChoice.SamplingRate, "B")
@@ -288,8 +287,6 @@ Public Class DortatecDemo
                 .ControlPan = True
             End With
 
-            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
-
             SignalBuffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(WaveFile, bufferDescription, SoundDevice)
             SignalBuffer.SetCurrentPosition(1)
             If Not (SignalBuffer Is Nothing) Then
@@ -299,6 +296,7 @@ Public Class DortatecDemo
                 Me.Enabled = False
             End While
             Me.Enabled = True
+            SignalBuffer.Dispose()
         End If
         If DortatecDemoComboBox.Text = "Harmonic complexes" Then
             Dim TheFreqMinuSD As Double = 1800
@@ -340,6 +338,7 @@ Public Class DortatecDemo
                 signalNull(j) = Nothing
             Next
 
+            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
             If InitialChoice.SoundCardResolution = 16 Then
                 If InitialChoice.Ear = "L" Or InitialChoice.Ear = "l" Then
                     ExtraFunctions.SaveSignalToWaveFile(signal, signalNull, "#.wav", InitialChoice.SamplingRate, "B")
@@ -369,8 +368,6 @@ Public Class DortatecDemo
                 .ControlPan = True
             End With
 
-            System.IO.Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
-
             SignalBuffer = New Microsoft.DirectX.DirectSound.SecondaryBuffer(WaveFile, bufferDescription, SoundDevice)
             SignalBuffer.SetCurrentPosition(1)
             If Not (SignalBuffer Is Nothing) Then
@@ -380,6 +377,7 @@ Public Class DortatecDemo
                 Me.Enabled = False
             End While
             Me.Enabled = True
+            SignalBuffer.Dispose()
         End If
 
     End Sub

@@ -355,19 +355,22 @@ Public Class ExtraFunctions
 
         Try
             ' Samples must lie within about ±1, since CShort throws OverflowException beyond the
-            ' Short range, which lands in the Catch. Slots 0..Length−2 are written, matching the
-            ' Length−1 frames in the header, so TTTT needs at least that many elements.
+            ' Short range, which lands in the Catch and returns False. Slots 0..Length−2 are
+            ' written, matching the Length−1 frames in the header, so TTTT needs at least that
+            ' many elements.
             For I = 0 To SSSS.Length - 2
                 'To increse/decrease voltage level the amplitude of the signal have to be increased/decreased here
                 bw.Write(CShort(32767 * SSSS(I)))
                 bw.Write(CShort(32767 * TTTT(I)))
             Next I
-            bw.Close()
-            fs.Close()
 
         Catch
             MsgBox("Level you requested cannot be acheived without increasing" & ControlChars.CrLf _
                    & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
+            Return False
+        Finally
+            bw.Close()
+            fs.Close()
         End Try
         Return True
     End Function
@@ -415,44 +418,47 @@ Public Class ExtraFunctions
         Dim NumberOfSamples As Integer
         Dim sampleRate As Integer
 
-        For i = 0 To 3
-            dummy = Chr(br.ReadByte)
-        Next i
+        Try
+            For i = 0 To 3
+                dummy = Chr(br.ReadByte)
+            Next i
 
-        storage = br.ReadInt32   'chunk size
+            storage = br.ReadInt32   'chunk size
 
-        For i = 0 To 7
-            dummy = Chr(br.ReadByte)
-        Next i
+            For i = 0 To 7
+                dummy = Chr(br.ReadByte)
+            Next i
 
-        storage = br.ReadInt32   'subchunk 1 size
-        ' This reads the 16-bit audio format and the channel count together as one Integer.
-        storage = br.ReadInt32   'audio format
+            storage = br.ReadInt32   'subchunk 1 size
+            ' This reads the 16-bit audio format and the channel count together as one Integer.
+            storage = br.ReadInt32   'audio format
 
-        sampleRate = br.ReadInt32   'sampling rate in Hz (e.g. 48000)
-        storage = br.ReadInt32   'byte rate
+            sampleRate = br.ReadInt32   'sampling rate in Hz (e.g. 48000)
+            storage = br.ReadInt32   'byte rate
 
-        storage = br.ReadInt16   'block allign  ) block align (c & bps)/8
-        storage = br.ReadInt16   'bits per sample
+            storage = br.ReadInt16   'block allign  ) block align (c & bps)/8
+            storage = br.ReadInt16   'bits per sample
 
-        For i = 0 To 3
-            dummy = Chr(br.ReadByte)
-        Next i
+            For i = 0 To 3
+                dummy = Chr(br.ReadByte)
+            Next i
 
 
-        ' The data size in bytes, halved, gives the count of 16-bit values, interleaved left/right
-        ' for stereo: 192000 bytes give 96000 values, or 48000 frames. This assumes the 44-byte
-        ' header with data straight after fmt; bits per sample is read but not checked.
-        NumberOfSamples = CInt(br.ReadInt32 / 2.0)
-        Dim ReadData(NumberOfSamples) As Integer
-        For i = 1 To NumberOfSamples
-            ReadData(i) = br.ReadInt16()
-        Next
-        br.Close()
-        fs.Close()
-        ' Slot 0 carries the sample rate, and the samples occupy 1..NumberOfSamples.
-        ReadData(0) = sampleRate
-        Return ReadData
+            ' The data size in bytes, halved, gives the count of 16-bit values, interleaved left/right
+            ' for stereo: 192000 bytes give 96000 values, or 48000 frames. This assumes the 44-byte
+            ' header with data straight after fmt; bits per sample is read but not checked.
+            NumberOfSamples = CInt(br.ReadInt32 / 2.0)
+            Dim ReadData(NumberOfSamples) As Integer
+            For i = 1 To NumberOfSamples
+                ReadData(i) = br.ReadInt16()
+            Next
+            ' Slot 0 carries the sample rate, and the samples occupy 1..NumberOfSamples.
+            ReadData(0) = sampleRate
+            Return ReadData
+        Finally
+            br.Close()
+            fs.Close()
+        End Try
     End Function
     Public Sub SaveSouncCardName()
         Dim FullFileName As String
@@ -529,11 +535,11 @@ Public Class ExtraFunctions
         FMSinglePiece_BeforeCutting = FiltersAndFFT.Filtering(FMSinglePiece_BeforeCutting, ResponseBox.Coeffs)
         'Cutting the transients should be done for each component
         'But that was not done in the old TFTN program 
-        For i = 0 To FMSinglePiece_AfterCutting.Length - 1
+        For i = 1 To FMSinglePiece_AfterCutting.Length - 1
             ' The filter output's first NumberOfCoefficients samples hold its start-up transient.
             ' The extra samples generated for that are dropped here, leaving VectorLength −
-            ' NumberOfCoefficients + 1 slots. Filtering must return at least VectorLength + 1
-            ' samples.
+            ' NumberOfCoefficients slots after slot 0, which stays 0. Filtering must return at
+            ' least VectorLength + 1 samples.
             FMSinglePiece_AfterCutting(i) = FMSinglePiece_BeforeCutting(i + TFS1.NumberOfCoefficients)
         Next
 
@@ -725,14 +731,15 @@ Public Class ExtraFunctions
 
             End If
             '=====================================================================================================================================
-            bw.Close()
-            fs.Close()
             Return True
         Catch
             MsgBox("Level you requested cannot be acheived without increasing" & ControlChars.CrLf _
                    & "the maximum output voltage from your system", MsgBoxStyle.OkOnly, "TFS TESTS warning message")
-            ' Unlike SaveSignalToWaveFile, this path reports failure with False.
+            ' As in SaveSignalToWaveFile, this path reports failure with False.
             Return False
+        Finally
+            bw.Close()
+            fs.Close()
         End Try
 
     End Function

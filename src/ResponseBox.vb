@@ -704,10 +704,10 @@ Partial Public Class ResponseBox
                 Else
                     ThisSignal = MakeSIStimulus_NOISE(SamplingRate, FundamentalFrequency, FrequencyDeviation, sig_dur, InitialChoice.BandwidthType, InitialChoice.Bandwidth)
                 End If
-                ' Signal_RMS is taken from the deviating stimulus and later passed to psd with the
-                ' other-ear noise.
-                Signal_RMS = ExtraFunctions.RMS(ThisSignal)
             End If
+            ' Signal_RMS is taken from the deviating stimulus and later passed to psd with the
+            ' other-ear noise.
+            Signal_RMS = ExtraFunctions.RMS(ThisSignal)
 
             For i = 1 To ThisSignal.Length - 1
                 TwogetherSignals(i) = ThisSignal(i)
@@ -1221,6 +1221,7 @@ Partial Public Class ResponseBox
 
                 SignalBuffer.Stop()
             End While
+            SignalBuffer.Dispose()
 
             Application.DoEvents()
             BreakButton.Enabled = True
@@ -1406,6 +1407,7 @@ Partial Public Class ResponseBox
                 Loop ' While CurrentPosition < SignalBuffer.Caps.BufferBytes
                 SignalBuffer.Stop()
             End While ' While SignalBuffer.Status.Playing
+            SignalBuffer.Dispose()
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
             '                        AFTER THE SIGNALS HAVE BEEN PRESENTED
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++

@@ -154,9 +154,10 @@ Public Class Settings
                 For i = 0 To (DBComboBox.Items.Count - 1)
 
                     newmdbFile = DBComboBox.Items(i)
-                    If s1 + ".mdb" = newmdbFile Then
-                        ' Same deliberate throw: a name that matches a listed file once ".mdb" is
-                        ' appended is rejected through the Catch.
+                    If String.Compare(s1 + ".mdb", newmdbFile, True) = 0 Or String.Compare(s1, newmdbFile, True) = 0 Then
+                        ' Same deliberate throw: a name that matches a listed file, as typed or
+                        ' once ".mdb" is appended and in any letter case, is rejected through the
+                        ' Catch.
                         Convert.ToDouble(" ")
                     End If
 
@@ -181,6 +182,10 @@ Public Class Settings
                 fs = System.IO.File.Create(s1)
                 fs.Close()
                 File.Delete(s1)
+                ' The database is made before the name is listed or saved, so a failure here
+                ' leaves the screen as it was for another try.
+                InitialChoice.NewDataBaseFulLocalization = InitialChoice.ApplicationRootDir + "\" + s1
+                TFS_ACCESS.AccessDataBaseCreation()
                 NewDBFilenameTextBox.Visible = False
                 NewDBFilenameLabel.Visible = False
                 DBComboBox.Items.Add(s1)
@@ -189,11 +194,9 @@ Public Class Settings
 
 
                 InitialChoice.DataBaseFileName = s1
-                InitialChoice.NewDataBaseFulLocalization = InitialChoice.ApplicationRootDir + "\" + InitialChoice.DataBaseFileName
                 Dim lines(1) As String
                 lines(0) = InitialChoice.DataBaseFileName
                 File.WriteAllLines(Directory.GetCurrentDirectory + "\" + "DataBase.txt", lines)
-                TFS_ACCESS.AccessDataBaseCreation()
                 ' The combo and Calibrate, locked when "new file" was chosen, are enabled again
                 ' only after a name is accepted.
                 DBComboBox.Enabled = True

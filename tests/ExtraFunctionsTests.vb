@@ -34,9 +34,17 @@ Public Class ExtraFunctionsTests
     End Sub
 
     <Fact>
-    Public Sub SampleOutOfRangeIsReported()
-        Dim Text As String = Messages(Sub() Forms.ExtraFunctions.SaveSignalToWaveFile({0, 2.0, 0}, {0, 0, 0}, Path.Combine(Work, "c.wav"), 48000, "B"))
+    Public Sub SampleOutOfRangeIsReportedAndTheFileIsLetGo()
+        Dim Name As String = Path.Combine(Work, "c.wav")
+        Dim Text As String = Messages(Sub() Forms.ExtraFunctions.SaveSignalToWaveFile({0, 2.0, 0}, {0, 0, 0}, Name, 48000, "B"))
         Assert.Contains("Level you requested cannot be acheived", Text)
+        ' Each writer closes the file it failed on, and so does a read of that file cut short,
+        ' so the next file can be written in its place.
+        Text = Messages(Sub() Forms.ExtraFunctions.SaveSignalTo24BIT_WaveFile({0, 3.0, 0}, {0, 0, 0}, Name, 48000))
+        Assert.Contains("Level you requested cannot be acheived", Text)
+        Assert.Throws(Of EndOfStreamException)(Function() Forms.ExtraFunctions.WaveRead(Name))
+        Assert.True(Forms.ExtraFunctions.SaveSignalToWaveFile({0, 0.5, 0}, {0, 0, 0}, Name, 48000, "B"))
+        Assert.Equal({48000, 0, 0, 16384, 0}, Forms.ExtraFunctions.WaveRead(Name))
     End Sub
 
     <Fact>

@@ -29,6 +29,13 @@ Public Class SettingsTests
         Assert.True(Box.NewDBFilenameTextBox.Visible)
         Assert.Contains("Wrong or existing .mdb file name", NewName(Box, ""))
         Assert.Contains("Wrong or existing .mdb file name", NewName(Box, "TFS_DataBase"))
+        Assert.Contains("Wrong or existing .mdb file name", NewName(Box, "TFS_DataBase.mdb"))
+        Assert.Contains("Wrong or existing .mdb file name", NewName(Box, "tfs_database"))
+        ' A name that no database can be made under is neither listed nor saved, and the box
+        ' stays for another name.
+        Assert.Contains("Wrong or existing .mdb file name", NewName(Box, "a=b"))
+        Assert.True(Box.NewDBFilenameTextBox.Visible)
+        Assert.DoesNotContain("a=b.mdb", Box.DBComboBox.Items.Cast(Of String))
         Assert.False(Box.CalibrateButton.Enabled)
 
         Assert.Equal("", NewName(Box, "Mine"))

@@ -125,6 +125,9 @@ Public Class TFS1Tests
         Form.DemoButton.PerformClick()
         Dim Demo As DortatecDemo = Forms.DortatecDemo
         Assert.True(Demo.Visible)
+        ' The first play writes and loads its file in the program's folder, whatever folder was
+        ' current.
+        Directory.SetCurrentDirectory(Path.GetTempPath())
         For Each Ear As String In {"L", "R"}
             Forms.InitialChoice.Ear = Ear
             For Each Choice As String In {"Sinusoidal tones", "Harmonic complexes"}
