@@ -11,40 +11,39 @@ Public Class ExtraFunctions
         ' then use "." as the decimal separator.
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo("en-US")
-        Dim a As String = Application.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
     End Sub
-    Function FindMax(ByVal xxx() As Double) As Double
+    Function FindMax(ByVal Values() As Double) As Double
         Dim max As Double
         Dim i As Long
 
         ' Index 0 is skipped. This returns the largest magnitude among slots 1..Length−1 and needs
         ' at least two elements.
-        max = Math.Abs(xxx(1))
-        For i = 1 To xxx.Length - 1
-            If Math.Abs(xxx(i)) > max Then max = Math.Abs(xxx(i))
+        max = Math.Abs(Values(1))
+        For i = 1 To Values.Length - 1
+            If Math.Abs(Values(i)) > max Then max = Math.Abs(Values(i))
         Next i
         FindMax = max
     End Function
-    Function FindMin(ByVal xxx() As Double) As Double
+    Function FindMin(ByVal Values() As Double) As Double
         Dim min As Double
         Dim i As Long
 
         ' This returns the smallest magnitude among slots 1..Length−1, with slot 0 skipped.
-        min = Math.Abs(xxx(1))
-        For i = 1 To xxx.Length - 1
-            If Math.Abs(xxx(i)) < min Then min = Math.Abs(xxx(i))
+        min = Math.Abs(Values(1))
+        For i = 1 To Values.Length - 1
+            If Math.Abs(Values(i)) < min Then min = Math.Abs(Values(i))
         Next i
         FindMin = min
     End Function
 
     'FIND HANNING WINDOW ENVELOPE
-    Function Hanning(ByVal SamplingRate As Double, ByVal xxx() As Double, ByVal RAMPS As Double) As Double()
+    Function Hanning(ByVal SamplingRate As Double, ByVal Signal() As Double, ByVal RAMPS As Double) As Double()
         Dim SampleCounter As Integer
         ' The ramp length is rounded down to an even count, with half used for each edge. Example:
         ' 48000 Hz and 0.02 s give 960 samples, a rise over 1..480 and a 480-sample fall ending at
         ' DurInSamps. NumSamps/2 must not exceed DurInSamps. Slot 0 is never weighted.
         Dim NumSamps As Integer = CInt(2 * Int(SamplingRate * RAMPS / 2.0))
-        Dim DurInSamps As Integer = xxx.Length - 1
+        Dim DurInSamps As Integer = Signal.Length - 1
         Dim Hann(DurInSamps) As Double
         'SIGNAL ENVELOPE
         For SampleCounter = 1 To CInt(NumSamps / 2)
@@ -60,22 +59,22 @@ Public Class ExtraFunctions
         For SampleCounter = 1 To DurInSamps
             ' The window is applied in place, so the caller's array is changed and the same array
             ' is returned.
-            xxx(SampleCounter) = xxx(SampleCounter) * Hann(SampleCounter)
+            Signal(SampleCounter) = Signal(SampleCounter) * Hann(SampleCounter)
         Next SampleCounter
-        Return xxx
+        Return Signal
     End Function
 
     ''' <summary>
-    ''' ZZZ ten times UZero_o gives 20 dB, and ZZZ 0 gives negative infinity.
+    ''' RMSValue ten times UZero_o gives 20 dB, and RMSValue 0 gives negative infinity.
     ''' </summary>
-    Function LevelCalc(ByVal ZZZ As Double, ByVal UZero_o As Double) As Double
-        'FUCTION CALCULATES LEVEL IN dB (SL or SPL) of signal present at the vector ZZZ 
+    Function LevelCalc(ByVal RMSValue As Double, ByVal UZero_o As Double) As Double
+        'FUCTION CALCULATES LEVEL IN dB (SL or SPL) of signal whose RMS value is RMSValue
         'with respect to zero value given in UZero_o
-        LevelCalc = 20.0 * Math.Log10(ZZZ / UZero_o)
+        LevelCalc = 20.0 * Math.Log10(RMSValue / UZero_o)
     End Function
-    Function LevelToRMS(ByVal BBB As Double, ByVal Uzero_o As Double) As Double
+    Function LevelToRMS(ByVal Level As Double, ByVal Uzero_o As Double) As Double
         ' This is the inverse of LevelCalc: 20 dB with Uzero_o 0.01 gives 0.1.
-        LevelToRMS = Uzero_o * (10 ^ (BBB / 20.0))
+        LevelToRMS = Uzero_o * (10 ^ (Level / 20.0))
     End Function
     Function LoadBinWhole(ByVal filename As String) As Double()
         Dim i As Integer
@@ -102,31 +101,31 @@ Public Class ExtraFunctions
         Log2 = Math.Log(x) / Math.Log(2)
 
     End Function
-    Function Normalize_RMS(ByVal xxx() As Double, ByVal N_RMS As Double) As Double()
+    Function Normalize_RMS(ByVal Signal() As Double, ByVal N_RMS As Double) As Double()
         Dim i As Long
         Dim CurrentRMS As Double
 
-        CurrentRMS = RMS(xxx)
-        For i = 0 To xxx.Length - 1
+        CurrentRMS = RMS(Signal)
+        For i = 0 To Signal.Length - 1
             ' Every slot, slot 0 included, is scaled. An all-zero input makes CurrentRMS 0 and
             ' gives NaN.
-            xxx(i) = xxx(i) * (N_RMS / CurrentRMS)
+            Signal(i) = Signal(i) * (N_RMS / CurrentRMS)
         Next i
 
-        Return xxx
+        Return Signal
     End Function
-    Function Normalize_PEAK(ByVal xxx() As Double, ByVal N_PEAK As Double) As Double()
+    Function Normalize_PEAK(ByVal Signal() As Double, ByVal N_PEAK As Double) As Double()
         Dim i As Long
         Dim currentPEAK As Double
 
-        currentPEAK = FindMax(xxx)
-        For i = 0 To xxx.Length - 1
+        currentPEAK = FindMax(Signal)
+        For i = 0 To Signal.Length - 1
             ' Slot 0 is scaled too, though the peak comes from slots 1 up. An all-zero input gives
             ' NaN.
-            xxx(i) = xxx(i) * (N_PEAK / currentPEAK)
+            Signal(i) = Signal(i) * (N_PEAK / currentPEAK)
         Next i
 
-        Return xxx
+        Return Signal
     End Function
 
     Private Sub ParseCommandLineArgs()
@@ -202,16 +201,16 @@ Public Class ExtraFunctions
         DelayInSeconds = True
     End Function
 
-    Function RMS(ByVal xxx() As Double) As Double
+    Function RMS(ByVal Signal() As Double) As Double
         'FUNCTION COMPUTES ROOT MEAN SQUARE VALUE OF AN SIGNAL
         Dim i As Long
         RMS = 0
-        For i = 0 To xxx.Length - 1
-            RMS = RMS + (xxx(i) * xxx(i))
+        For i = 0 To Signal.Length - 1
+            RMS = RMS + (Signal(i) * Signal(i))
         Next i
         ' The sum includes slot 0 but divides by Length − 1, which suits arrays whose data sit in
         ' slots 1..Length−1 with slot 0 at zero. A one-element array divides by zero.
-        RMS = Math.Sqrt(RMS / (xxx.Length - 1))
+        RMS = Math.Sqrt(RMS / (Signal.Length - 1))
     End Function
     Function SaveBin(ByVal filename As String, ByVal data() As Double) As Boolean
         Dim fs As FileStream = New FileStream(filename, FileMode.Create)
@@ -294,8 +293,8 @@ Public Class ExtraFunctions
         End If
 
     End Sub
-    Function SaveSignalToWaveFile(ByVal SSSS() As Double,
-                                  ByVal TTTT() As Double,
+    Function SaveSignalToWaveFile(ByVal FirstChannel() As Double,
+                                  ByVal SecondChannel() As Double,
                                   ByVal filename As String,
                                   ByVal SamplingRate As Integer,
                                   ByVal Channel As String) As Boolean
@@ -319,7 +318,7 @@ Public Class ExtraFunctions
 
         ' The RIFF size excludes the 8-byte RIFF tag and size field: frames·4 data bytes plus the
         ' 36 remaining header bytes. 48000 frames give 192036.
-        bw.Write((SSSS.Length - 1) * 4 + 44 - 8)     'ile size minus 8 bytes  (.Write writes data in Lowend notatiom)
+        bw.Write((FirstChannel.Length - 1) * 4 + 44 - 8)     'ile size minus 8 bytes  (.Write writes data in Lowend notatiom)
         bw.Write("W"c)
         bw.Write("A"c)
         bw.Write("V"c)
@@ -349,19 +348,19 @@ Public Class ExtraFunctions
         bw.Write("a"c)
         bw.Write("t"c)
         bw.Write("a"c)
-        bw.Write((SSSS.Length - 1) * 4)
+        bw.Write((FirstChannel.Length - 1) * 4)
         'data size
 
 
         Try
             ' Samples must lie within about ±1, since CShort throws OverflowException beyond the
             ' Short range, which lands in the Catch and returns False. Slots 0..Length−2 are
-            ' written, matching the Length−1 frames in the header, so TTTT needs at least that
-            ' many elements.
-            For I = 0 To SSSS.Length - 2
+            ' written, matching the Length−1 frames in the header, so SecondChannel needs at least
+            ' that many elements.
+            For I = 0 To FirstChannel.Length - 2
                 'To increse/decrease voltage level the amplitude of the signal have to be increased/decreased here
-                bw.Write(CShort(32767 * SSSS(I)))
-                bw.Write(CShort(32767 * TTTT(I)))
+                bw.Write(CShort(32767 * FirstChannel(I)))
+                bw.Write(CShort(32767 * SecondChannel(I)))
             Next I
 
         Catch
@@ -378,7 +377,6 @@ Public Class ExtraFunctions
         Dim i As Integer
         Dim k As Integer
 
-        Dim n As Integer = z.Length
         Dim temp As Double
 
         For i = 0 To z.Length - 1
@@ -399,7 +397,7 @@ Public Class ExtraFunctions
     ''' Vol is attenuated by Head dB: Vol 1 and Head 20 give 0.1.
     ''' </summary>
     Function U_Zero(ByVal Vol As Double, ByVal Head As Double) As Double
-        U_Zero = CDbl(Vol) * (10.0 ^ (-1.0 * CDbl(Head) / 20.0))
+        U_Zero = Vol * (10.0 ^ (-1.0 * Head / 20.0))
     End Function
     Function WaveRead(ByVal filename As String) As Integer()
 
@@ -470,23 +468,23 @@ Public Class ExtraFunctions
         Dim FMStartingPhase As Double
         Dim ComponCounter As Integer
         Dim TwoPi As Double = 2.0 * Math.PI
-        Dim SamplingRate As Double = CDbl(InitialChoice.SamplingRate)
-        Dim FundamentalFrequency As Double = CDbl(TFS1.FundamentalFrequency)
-        Dim FrequencyShift As Double = CDbl(Deviation)
+        Dim SamplingRate As Double = InitialChoice.SamplingRate
+        Dim FundamentalFrequency As Double = TFS1.FundamentalFrequency
+        Dim FrequencyShift As Double = Deviation
         Dim VectorLength As Integer = CInt(Int(TFS1.sig_dur_TFS1 * SamplingRate) + TFS1.NumberOfCoefficients)
         Dim FMSinglePiece_BeforeCutting(VectorLength) As Double
         Dim FMSinglePiece_AfterCutting(VectorLength - TFS1.NumberOfCoefficients) As Double
         Dim FMStartingDeviation As Double
 
         'SIGNAL GENERATION FOR TFS1
-        For ComponCounter = 1 To CInt(TFS1.NumberOfComponents)
+        For ComponCounter = 1 To TFS1.NumberOfComponents
             ' R gives a random phase in [0, 2π) and C a fixed π/2. Any other value keeps the
             ' previous component's phase, starting from 0.
             If TFS1.ComponentPhases = "R" Or TFS1.ComponentPhases = "r" Then
                 FMStartingPhase = TwoPi * Rnd()
             End If
             If TFS1.ComponentPhases = "C" Or TFS1.ComponentPhases = "c" Then
-                FMStartingPhase = CDbl(Math.PI / 2.0)
+                FMStartingPhase = Math.PI / 2.0
             End If
             If InitialChoice.DeviationType.ToUpper = "CON" Then
                 FMStartingDeviation = InitialChoice.FMStartingDeviation
@@ -565,16 +563,16 @@ Public Class ExtraFunctions
             ' 20·log10(MeasuredVoltage), minus 4. Example: SignalLevel 70, MeasuredVoltage 2 and
             ' no roving give 59.98 dB, an RMS of about 998·UZero. Normalize_RMS scales in place,
             ' so its return value is not needed.
-            Normalize_RMS(FMSinglePiece_AfterCutting, LevelToRMS(CDbl(TFS1.SignalLevel) + LevelRovingFactor - (20.0 * Math.Log10(InitialChoice.MeasuredVoltage)) - 4, InitialChoice.UZero))
+            Normalize_RMS(FMSinglePiece_AfterCutting, LevelToRMS(TFS1.SignalLevel + LevelRovingFactor - (20.0 * Math.Log10(InitialChoice.MeasuredVoltage)) - 4, InitialChoice.UZero))
         Else
-            Normalize_RMS(FMSinglePiece_AfterCutting, LevelToRMS(CDbl(TFS1.SignalLevel) - (20.0 * Math.Log10(InitialChoice.MeasuredVoltage)) - 4, InitialChoice.UZero))
+            Normalize_RMS(FMSinglePiece_AfterCutting, LevelToRMS(TFS1.SignalLevel - (20.0 * Math.Log10(InitialChoice.MeasuredVoltage)) - 4, InitialChoice.UZero))
         End If
 
         Return FMSinglePiece_AfterCutting
 
     End Function
-    Function SaveSignalTo24BIT_WaveFile(ByVal SSSS() As Double,
-                                        ByVal TTTT() As Double,
+    Function SaveSignalTo24BIT_WaveFile(ByVal FirstChannel() As Double,
+                                        ByVal SecondChannel() As Double,
                                         ByVal filename As String,
                                         ByVal SamplingRate As Integer) As Boolean
 
@@ -594,7 +592,7 @@ Public Class ExtraFunctions
         bw.Write("F"c)
 
         ' The same rule applies with 6 bytes per frame: 48000 frames give 288036.
-        bw.Write((SSSS.Length - 1) * 6 + 44 - 8)     'ile size minus 8 bytes  (.Write writes data in Lowend notatiom)
+        bw.Write((FirstChannel.Length - 1) * 6 + 44 - 8)     'ile size minus 8 bytes  (.Write writes data in Lowend notatiom)
         bw.Write("W"c)
         bw.Write("A"c)
         bw.Write("V"c)
@@ -624,7 +622,7 @@ Public Class ExtraFunctions
         bw.Write("a"c)
         bw.Write("t"c)
         bw.Write("a"c)
-        bw.Write((SSSS.Length - 1) * 6)
+        bw.Write((FirstChannel.Length - 1) * 6)
 
         Try
 
@@ -633,17 +631,17 @@ Public Class ExtraFunctions
 
             If filename = Directory.GetCurrentDirectory() & "\AdditionalSignals\_AdditionalSignal.wav" Then
 
-                ' Ear r puts SSSS in the first channel of each frame and zeros in the second; l
-                ' puts zeros first and TTTT second. The filename must equal this path built from
-                ' the current directory exactly.
+                ' Ear r puts FirstChannel in the first channel of each frame and zeros in the
+                ' second; l puts zeros first and SecondChannel second. The filename must equal this
+                ' path built from the current directory exactly.
                 If InitialChoice.Ear = "r" Or InitialChoice.Ear = "R" Then
-                    For I = 0 To SSSS.Length - 2
+                    For I = 0 To FirstChannel.Length - 2
 
                         ' Scale to the 24-bit range, then store negatives as 24-bit two's
                         ' complement. Example: x = -0.5 gives Fix(-0.5 * 8388606) = -4194303, then
                         ' 16777216 - 4194303 = 12582913 = &HC00001. T2 is the high byte, S1 the
                         ' middle and S2 the low, written low first as 01 00 C0.
-                        T1 = Fix(SSSS(I) * (2 ^ 23 - 2))
+                        T1 = Fix(FirstChannel(I) * (2 ^ 23 - 2))
                         If T1 < 0 Then T1 = CInt(2 ^ 24 - Math.Abs(T1))
                         T2 = Fix(T1 / 2 ^ 16)
                         S1 = Fix((T1 - 65536 * T2) / 2 ^ 8)
@@ -661,12 +659,12 @@ Public Class ExtraFunctions
                 End If
 
                 If InitialChoice.Ear = "l" Or InitialChoice.Ear = "L" Then
-                    For I = 0 To SSSS.Length - 2
+                    For I = 0 To FirstChannel.Length - 2
 
                         bw.Write(CByte(0))
                         bw.Write(CByte(0))
                         bw.Write(CByte(0))
-                        T3 = Fix(TTTT(I) * (2 ^ 23 - 2))
+                        T3 = Fix(SecondChannel(I) * (2 ^ 23 - 2))
                         If T3 < 0 Then T3 = CInt(2 ^ 24 - Math.Abs(T3))
                         T4 = Fix(T3 / 2 ^ 16)
                         S3 = Fix((T3 - 65536 * T4) / 2 ^ 8)
@@ -684,10 +682,10 @@ Public Class ExtraFunctions
 
                 '**********************************************************************************
             ElseIf filename = Directory.GetCurrentDirectory() & "\Calibration_Tone_24B.wav" Then
-                ' Both channels are written, SSSS first, as in the default branch.
-                For I = 0 To SSSS.Length - 2
+                ' Both channels are written, FirstChannel first, as in the default branch.
+                For I = 0 To FirstChannel.Length - 2
 
-                    T1 = Fix(SSSS(I) * (2 ^ 23 - 2))
+                    T1 = Fix(FirstChannel(I) * (2 ^ 23 - 2))
                     If T1 < 0 Then T1 = CInt(2 ^ 24 - Math.Abs(T1))
                     T2 = Fix(T1 / 2 ^ 16)
                     S1 = Fix((T1 - 65536 * T2) / 2 ^ 8)
@@ -697,7 +695,7 @@ Public Class ExtraFunctions
                     bw.Write(CByte(S1))
                     bw.Write(CByte(T2))
 
-                    T3 = Fix(TTTT(I) * (2 ^ 23 - 2))
+                    T3 = Fix(SecondChannel(I) * (2 ^ 23 - 2))
                     If T3 < 0 Then T3 = CInt(2 ^ 24 - Math.Abs(T3))
                     T4 = Fix(T3 / 2 ^ 16)
                     S3 = Fix((T3 - 65536 * T4) / 2 ^ 8)
@@ -709,14 +707,14 @@ Public Class ExtraFunctions
                 Next I
 
             Else
-                For I = 0 To SSSS.Length - 2
+                For I = 0 To FirstChannel.Length - 2
 
-                    T1 = Fix(SSSS(I) * (2 ^ 23 - 2))
+                    T1 = Fix(FirstChannel(I) * (2 ^ 23 - 2))
                     If T1 < 0 Then T1 = CInt(2 ^ 24 - Math.Abs(T1))
                     T2 = Fix(T1 / 2 ^ 16)
                     S1 = Fix((T1 - 65536 * T2) / 2 ^ 8)
                     S2 = T1 - 256 * S1 - 65536 * T2
-                    T3 = Fix(TTTT(I) * (2 ^ 23 - 2))
+                    T3 = Fix(SecondChannel(I) * (2 ^ 23 - 2))
                     If T3 < 0 Then T3 = CInt(2 ^ 24 - Math.Abs(T3))
                     T4 = Fix(T3 / 2 ^ 16)
                     S3 = Fix((T3 - 65536 * T4) / 2 ^ 8)
@@ -749,8 +747,8 @@ Public Class ExtraFunctions
         Dim StartingPhase As Double
         ' This overwrites InitialChoice.CarrierFrequencyOfAM as a side effect.
         InitialChoice.CarrierFrequencyOfAM = TFS1.LowestComponentInPassband
-        Dim SamplingRate As Double = CDbl(TFS1.SamplingRate)
-        Dim Carrier As Double = CDbl(InitialChoice.CarrierFrequencyOfAM)
+        Dim SamplingRate As Double = TFS1.SamplingRate
+        Dim Carrier As Double = InitialChoice.CarrierFrequencyOfAM
         Dim SignalAddedToCarrier As Double = CDbl(Deviation)
         'NEXT LINES ARE USED TO DETERMINE THE DURATION IN SAMPLES
         Dim VectorLength As Integer = CInt(Int(TFS1.sig_dur_TFS1 * SamplingRate) + TFS1.NumberOfCoefficients)
@@ -759,7 +757,7 @@ Public Class ExtraFunctions
 
 
         'SIGNAL GENERATION FOR TFS1
-        Carrier = CDbl(InitialChoice.CarrierFrequencyOfAM)
+        Carrier = InitialChoice.CarrierFrequencyOfAM
 
 
         If InitialChoice.ModulationType = "LINmod" Then
@@ -780,11 +778,11 @@ Public Class ExtraFunctions
 
             StartingPhase = 2.0 * Math.PI * Rnd() 'CONSTANT [0,1]
             For i = 1 To VectorLength ' Generate samples
-                Dim t As Double = CDbl(i / SamplingRate)
+                Dim t As Double = i / SamplingRate
                 Dim AMy As Double
                 'NOTE FOLLOWING SIGNAL GENERATION IS FOR TFS1 not for TFTN
                 'TFS1-CODE-------------------------------------------------------------------------
-                AMy = CDbl(InitialChoice.AMDepth) * (Math.Sin(CDbl(2.0 * Math.PI * CDbl(InitialChoice.AMRate) * t)) - 1.0) / 40.0
+                AMy = InitialChoice.AMDepth * (Math.Sin(2.0 * Math.PI * InitialChoice.AMRate * t) - 1.0) / 40.0
                 AMSinglePiece_BeforeCutting(i) = (10.0 ^ (AMy)) * (Math.Sin(2.0 * Math.PI * (Carrier + SignalAddedToCarrier) * t))
                 'TFS1-CODE-------------------------------------------------------------------------
             Next
@@ -803,7 +801,7 @@ Public Class ExtraFunctions
         'vvvvvvvvv
         Hanning(TFS1.SamplingRate, AMSinglePiece_AfterCutting, TFS1.TFS1Ramps)
         'LEVEL SCALING
-        Normalize_RMS(AMSinglePiece_AfterCutting, InitialChoice.UZero * 10.0 ^ (CDbl(TFS1.SignalLevel) / 20.0))
+        Normalize_RMS(AMSinglePiece_AfterCutting, InitialChoice.UZero * 10.0 ^ (TFS1.SignalLevel / 20.0))
         ' The RMS target above uses SignalLevel only, with no roving, MeasuredVoltage or −4 dB
         ' term.
         Return AMSinglePiece_AfterCutting
@@ -813,11 +811,11 @@ Public Class ExtraFunctions
 
         Dim j, i As Integer
         Dim TotalStimulusLengthInSamps As Integer = CInt(Int(TFS1.SamplingRate * TFS1.sig_dur_total))
-        Dim SingleSegLengthInSamps As Integer = CInt(Int(CDbl(TFS1.sig_dur_TFS1) * CDbl(TFS1.SamplingRate)))
+        Dim SingleSegLengthInSamps As Integer = CInt(Int(TFS1.sig_dur_TFS1 * TFS1.SamplingRate))
         ' This is floored from the summed duration, not taken as the sum of the two floored
         ' counts.
-        Dim SingleSegAndISILengthInSamps As Integer = CInt(Int(CDbl(TFS1.SamplingRate) * (CDbl(TFS1.sig_dur_TFS1) + TFS1.InnerISI)))
-        Dim ISIinSamps As Integer = CInt(Int(CDbl(TFS1.SamplingRate) * (TFS1.InnerISI)))
+        Dim SingleSegAndISILengthInSamps As Integer = CInt(Int(TFS1.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI)))
+        Dim ISIinSamps As Integer = CInt(Int(TFS1.SamplingRate * TFS1.InnerISI))
         Dim AMOneSegment(SingleSegLengthInSamps) As Double
         Dim AMOneSegmentAndISI(SingleSegAndISILengthInSamps) As Double
         ' AMStimulus holds a plain segment at 1..SingleSegLengthInSamps, followed by three blocks
@@ -845,14 +843,14 @@ Public Class ExtraFunctions
             End If
 
             'Adding ISI between repetitions
-            For j = 1 To CInt(SingleSegLengthInSamps)
+            For j = 1 To SingleSegLengthInSamps
                 ' Slots 0..ISIinSamps are never written, so they stay zero and form the silent
                 ' gap. The array is reused across blocks.
                 AMOneSegmentAndISI(j + ISIinSamps) = AMOneSegment(j)
             Next j
             'NOW PUT EVERYTHING TOGETHER
             '----------------------------
-            For j = 1 * i To SingleSegAndISILengthInSamps
+            For j = i To SingleSegAndISILengthInSamps
                 AMStimulus(SingleSegLengthInSamps + j + ((i - 1) * SingleSegAndISILengthInSamps) - 1) = AMOneSegmentAndISI(j)
             Next j
 
@@ -864,16 +862,16 @@ Public Class ExtraFunctions
 
         Dim j, i As Integer
         Dim TotalStimulusLengthInSamps As Integer = CInt(Int(TFS1.SamplingRate * TFS1.sig_dur_total))
-        Dim SingleSegLengthInSamps As Integer = CInt(Int(CDbl(TFS1.sig_dur_TFS1) * CDbl(TFS1.SamplingRate)))
-        Dim SingleSegAndISILengthInSamps As Integer = CInt(Int(CDbl(TFS1.SamplingRate) * (CDbl(TFS1.sig_dur_TFS1) + TFS1.InnerISI)))
-        Dim ISIinSamps As Integer = CInt(Int(CDbl(TFS1.SamplingRate) * (TFS1.InnerISI)))
+        Dim SingleSegLengthInSamps As Integer = CInt(Int(TFS1.sig_dur_TFS1 * TFS1.SamplingRate))
+        Dim SingleSegAndISILengthInSamps As Integer = CInt(Int(TFS1.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI)))
+        Dim ISIinSamps As Integer = CInt(Int(TFS1.SamplingRate * TFS1.InnerISI))
         Dim AMOneSegment(SingleSegLengthInSamps) As Double
         Dim AMOneSegmentAndISI(SingleSegAndISILengthInSamps) As Double
         Dim AMStimulus(TotalStimulusLengthInSamps) As Double
 
         ' Only SignalType S, in either case, generates anything; otherwise an all-zero array is
         ' returned. All four segments use zero deviation.
-        If CStr(InitialChoice.SignalType).ToUpper = "S" Then
+        If InitialChoice.SignalType.ToUpper = "S" Then
             AMOneSegment = AMSinglePieceGeneration(0)
 
             For j = 1 To SingleSegLengthInSamps
@@ -886,11 +884,11 @@ Public Class ExtraFunctions
                 'IF IT IS FIRST REPETITION ADD AT FRONT OFF
                 AMOneSegment = AMSinglePieceGeneration(0) 'EVEN INTERVAL WITH NO DEVIATION
 
-                For j = 1 To CInt(SingleSegLengthInSamps)
+                For j = 1 To SingleSegLengthInSamps
                     AMOneSegmentAndISI(j + ISIinSamps) = AMOneSegment(j)
                 Next j
 
-                For j = 1 * i To SingleSegAndISILengthInSamps
+                For j = i To SingleSegAndISILengthInSamps
                     AMStimulus(SingleSegLengthInSamps + j + ((i - 1) * SingleSegAndISILengthInSamps) - 1) = AMOneSegmentAndISI(j)
                 Next j
 
