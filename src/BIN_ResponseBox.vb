@@ -20,7 +20,7 @@ Public Class BIN_ResponseBox
     Public AdaptiveValue As Double
     Public SignalInterval As Integer
     Public TurnpointNumber As Integer = 0
-    Public NumberOfCOrrectAnswers As Integer = 0
+    Public NumberOfCorrectAnswers As Integer = 0
     ''' <summary>
     ''' "down" after a step that makes the task harder, "up" after one that makes it easier.
     ''' </summary>
@@ -185,15 +185,15 @@ Public Class BIN_ResponseBox
     ''' </summary>
     Public Sub ResponseAnalysis(ByVal Correct As Boolean)
         If Correct Then
-            NumberOfCOrrectAnswers = NumberOfCOrrectAnswers + 1
-            If NumberOfCOrrectAnswers < 2 Then Exit Sub
+            NumberOfCorrectAnswers = NumberOfCorrectAnswers + 1
+            If NumberOfCorrectAnswers < 2 Then Exit Sub
             If Direction = "up" Then Turnpoint()
             Direction = "down"
         Else
             If Direction = "down" Then Turnpoint()
             Direction = "up"
         End If
-        NumberOfCOrrectAnswers = 0
+        NumberOfCorrectAnswers = 0
 
         Dim StepStep As Double = SmallStep
         If TurnpointNumber < 1 Then StepStep = SmallStep ^ 3

@@ -132,7 +132,7 @@ Partial Public Class ResponseBox
     Public PinknoiseDuration As Double
     Public K_Counter As Integer = 0
 
-    Public Shared NumberOfCOrrectAnswers As Integer = 0
+    Public Shared NumberOfCorrectAnswers As Integer = 0
     Private Overfloat As Boolean = True
 
 
@@ -248,7 +248,6 @@ Partial Public Class ResponseBox
         ' shapes it with the filter, and
         ' adds onset and offset ramps.
 
-        Dim SamplingRate As Double = Me.SamplingRate
         Dim FundamentalFrequency As Double = Me.FundamentalFrequency
         Dim i, j, NoOfSignalPoints As Integer
         Dim Phase, Time As Double
@@ -354,12 +353,12 @@ Partial Public Class ResponseBox
 
         Dim Stimulus() As Double
         Dim SignalForShifting() As Double
-        Dim PinkNoise() As Double
+        Dim FinalSignal() As Double
         Dim j, i As Integer
 
         ReDim Stimulus(NoOfSigTonePts)
         ReDim SignalForShifting(NoOfSigTonePts_PlusISI)
-        ReDim PinkNoise(NoOfSigPts)
+        ReDim FinalSignal(NoOfSigPts)
 
         ' Each piece is generated afresh, so random phases or practice-mode level roving make the
         ' four pieces differ even at zero deviation.
@@ -369,7 +368,7 @@ Partial Public Class ResponseBox
             '   !***************************************** Signal first
 
             For i = 1 To NoOfSigTonePts
-                PinkNoise(i) = Stimulus(i)     ' first signal starts at i=1
+                FinalSignal(i) = Stimulus(i)     ' first signal starts at i=1
             Next
 
 
@@ -383,8 +382,8 @@ Partial Public Class ResponseBox
                     SignalForShifting(i + NoOfISIsPts) = Stimulus(i)
                 Next
 
-                For i = 1 * j To NoOfSigTonePts_PlusISI      '   shift ISI + SIGNAL
-                    PinkNoise(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
+                For i = j To NoOfSigTonePts_PlusISI      '   shift ISI + SIGNAL
+                    FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
                 Next
 
             Next
@@ -395,7 +394,7 @@ Partial Public Class ResponseBox
 
             Stimulus = ExtraFunctions.FMSinglePieceGeneration(0)
             For i = 1 To NoOfSigTonePts
-                PinkNoise(i) = Stimulus(i)     ' first signal starts at i=1
+                FinalSignal(i) = Stimulus(i)     ' first signal starts at i=1
             Next
 
 
@@ -407,15 +406,15 @@ Partial Public Class ResponseBox
                     SignalForShifting(i + NoOfISIsPts) = Stimulus(i)
                 Next
 
-                For i = 1 * j To NoOfSigTonePts_PlusISI        '   shift ISI + SIGNAL
-                    PinkNoise(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
+                For i = j To NoOfSigTonePts_PlusISI        '   shift ISI + SIGNAL
+                    FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
                 Next
 
             Next
 
         End If
 
-        MakeNoneSIStimulus = PinkNoise
+        MakeNoneSIStimulus = FinalSignal
     End Function    ' # MakeNoneSIStimulus
 
 
@@ -440,12 +439,12 @@ Partial Public Class ResponseBox
 
         Dim Stimulus() As Double
         Dim SignalForShifting() As Double
-        Dim PinkNoise() As Double
+        Dim FinalSignal() As Double
         Dim j, i As Integer
 
         ReDim Stimulus(NoOfSigTonePts)
         ReDim SignalForShifting(NoOfSigTonePts_PlusISI)
-        ReDim PinkNoise(NoOfSigPts)
+        ReDim FinalSignal(NoOfSigPts)
 
         ' Only "S" and "F" are filled; any other SignalType returns an all-zero array. OLEK calls
         ' the _NOISE builders for other types instead.
@@ -454,7 +453,7 @@ Partial Public Class ResponseBox
 
             '   !***************************************** Signal first
             For i = 1 To NoOfSigTonePts
-                PinkNoise(i) = Stimulus(i)     ' first signal starts at i=1
+                FinalSignal(i) = Stimulus(i)     ' first signal starts at i=1
             Next
 
             ' !***************************************** Signals 2,3,4
@@ -476,13 +475,13 @@ Partial Public Class ResponseBox
                 Next
 
 
-                For i = 1 * j To NoOfSigTonePts_PlusISI      '   shift ISI + SIGNAL
+                For i = j To NoOfSigTonePts_PlusISI      '   shift ISI + SIGNAL
 
 
                     ' With 280 tone points and 80 gap points a slot is 360 points long, and pieces
                     ' 2, 3 and 4 begin at indices 360, 720 and 1080. The last written index stays
                     ' within the NoOfSigPts bound.
-                    PinkNoise(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
+                    FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
 
                 Next
 
@@ -497,7 +496,7 @@ Partial Public Class ResponseBox
             ' indices up to NoOfSigTonePts are read.
             Stimulus = ExtraFunctions.FMSinglePieceGeneration(0)
             For i = 1 To NoOfSigTonePts
-                PinkNoise(i) = Stimulus(i)     ' first signal starts at i=1
+                FinalSignal(i) = Stimulus(i)     ' first signal starts at i=1
             Next
 
             ' !***************************************** Signals 2,3,4
@@ -515,16 +514,16 @@ Partial Public Class ResponseBox
                 Next
 
 
-                For i = 1 * j To NoOfSigTonePts_PlusISI        '   shift ISI + SIGNAL
+                For i = j To NoOfSigTonePts_PlusISI        '   shift ISI + SIGNAL
 
-                    PinkNoise(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
+                    FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
 
                 Next
 
             Next                                '                     Next J
 
         End If
-        MakeSIStimulus = PinkNoise
+        MakeSIStimulus = FinalSignal
     End Function    ' # MakeSIStimulus
 
     ''' <summary>
@@ -580,7 +579,7 @@ Partial Public Class ResponseBox
                 SignalForShifting(i + NoOfISIsPts) = Stimulus(i)
             Next
 
-            For i = 1 * j To NoOfSigTonePts_PlusISI              '   shift ISI + SIGNAL
+            For i = j To NoOfSigTonePts_PlusISI              '   shift ISI + SIGNAL
 
 
                 FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
@@ -640,7 +639,7 @@ Partial Public Class ResponseBox
                 SignalForShifting(i + NoOfISIsPts) = Stimulus(i)
             Next
 
-            For i = 1 * j To NoOfSigTonePts_PlusISI              '   shift ISI + SIGNAL
+            For i = j To NoOfSigTonePts_PlusISI              '   shift ISI + SIGNAL
 
 
                 FinalSignal(NoOfSigTonePts + i + (j - 1) * NoOfSigTonePts_PlusISI - 1) = SignalForShifting(i)
@@ -675,14 +674,12 @@ Partial Public Class ResponseBox
         ' The second interval starts sig_dur_total + isi after the first. At 16000 Hz with
         ' sig_dur_total 0.085 s and isi 0.5 s, that is index 9360, and the two intervals end near
         ' 10720 points.
-        Dim NoOfSampPointsForShifting As Integer = Int(Convert.ToInt32(SamplingRate) * (sig_dur_total + isi))
+        Dim NoOfSampPointsForShifting As Integer = Int(SamplingRate * (sig_dur_total + isi))
 
 
         Dim TwogetherSignals() As Double
-        Dim PinkNoise() As Double
 
         ReDim TwogetherSignals(NoOfSampPoints + 2)
-        ReDim PinkNoise(Int(SamplingRate * sig_dur_total))
 
         ' Signals are placed 0.3 s into the noise, and GetPlayedNoise takes 0.6 s more than the
         ' signals need. The noise therefore runs 0.3 s before and 0.3 s after them.
@@ -811,10 +808,6 @@ Partial Public Class ResponseBox
 
         Else
             ' if NOISE not used
-            For i = 1 To Int(SamplingRate * sig_dur)
-                PinkNoise(i) = TwogetherSignals(i)
-            Next
-
 
             ' Without noise the same signal goes to both channels, with no 0.3 s lead-in and no
             ' ramp over the whole trial.
@@ -859,7 +852,7 @@ Partial Public Class ResponseBox
 
         ' Bytes per stereo frame: 4 for 16-bit, 6 for 24-bit. Buffer positions are in bytes, so
         ' 16-bit at 16000 Hz is 64000 bytes per second.
-        Dim RateOfResponces As Integer = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
+        Dim BytesPerFrame As Integer = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
 
 
         ' Select and initialize the SOUND CARD 
@@ -901,7 +894,7 @@ Partial Public Class ResponseBox
             CurrentPosition = SignalBuffer.WritePosition + 1
             ' With 16-bit, 16000 Hz and sig_dur_total 0.085 s, button 1 stays blue until 4 × 16000
             ' × 0.235 = 15040 bytes.
-            While CurrentPosition < (RateOfResponces * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
+            While CurrentPosition < (BytesPerFrame * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
                 CurrentPosition = SignalBuffer.WritePosition + 1
                 ResponseButton1.Visible = True
                 ResponseButton1.BackColor = Color.Blue
@@ -914,7 +907,7 @@ Partial Public Class ResponseBox
             End While
 
             CurrentPosition = (SignalBuffer.WritePosition)
-            Do While CurrentPosition >= RateOfResponces * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + sig_dur_total + 0.05))
+            Do While CurrentPosition >= BytesPerFrame * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total + 0.05))
 
                 CurrentPosition = SignalBuffer.WritePosition
                 ResponseButton1.BackColor = Color.LightGray
@@ -926,7 +919,7 @@ Partial Public Class ResponseBox
             Loop
 
             CurrentPosition = SignalBuffer.WritePosition
-            Do While CurrentPosition >= ((RateOfResponces * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + 2 * sig_dur_total))
+            Do While CurrentPosition >= ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + 2 * sig_dur_total))
 
                 CurrentPosition = (SignalBuffer.WritePosition)
                 ResponseButton1.BackColor = Color.LightGray
@@ -998,7 +991,7 @@ Partial Public Class ResponseBox
         ResponseButton2.Enabled = True
 
         ' The staircase starts with no correct answers counted.
-        NumberOfCOrrectAnswers = 0
+        NumberOfCorrectAnswers = 0
 
     End Sub ' Five_initial_trials
 
@@ -1023,9 +1016,9 @@ Partial Public Class ResponseBox
     Private Function GetPlayedNoise() As Double()
 
         Dim NoOfSampPointsToSave As Integer = Int(SamplingRate * (2 * sig_dur_total + isi + 0.6))
-        Dim PinkNoise() As Double
+        Dim PlayedNoise() As Double
 
-        ReDim PinkNoise(NoOfSampPointsToSave)
+        ReDim PlayedNoise(NoOfSampPointsToSave)
 
         ' The start is drawn below NumberOfNoiseSamples − NoOfSampPointsToSave − 100, so the
         ' stretch stays inside Noise with at least 100 samples to spare. A trial must therefore be
@@ -1034,11 +1027,11 @@ Partial Public Class ResponseBox
         Dim WhichNoise As Integer = CInt(Int(Rnd() * (NumberOfNoiseSamples - NoOfSampPointsToSave - 100)))
 
         For i = 1 To NoOfSampPointsToSave
-            PinkNoise(i) = Noise(WhichNoise + i)
+            PlayedNoise(i) = Noise(WhichNoise + i)
 
         Next
 
-        GetPlayedNoise = PinkNoise
+        GetPlayedNoise = PlayedNoise
     End Function 'getplayednoise   
 
     ''' <summary>
@@ -1113,11 +1106,11 @@ Partial Public Class ResponseBox
     ''' </summary>
     Public Sub MainExperimentType2(ByVal Response As Integer)
 
-        Dim RateOfResponces As Integer
+        Dim BytesPerFrame As Integer
         ExperimentType = 2
 
         Dim AudioFileName As String
-        RateOfResponces = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
+        BytesPerFrame = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
         TFS1.OverTextBox.Visible = True
         Me.SelectNextControl(BreakButton, True, True, True, True)
         ' The first call brings the last staircase answer, which ResponseAnalysis already scored.
@@ -1176,7 +1169,7 @@ Partial Public Class ResponseBox
                 BreakButton.Enabled = False
 
                 CurrentPosition = (SignalBuffer.WritePosition) + 1
-                Do While CurrentPosition < (RateOfResponces * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
+                Do While CurrentPosition < (BytesPerFrame * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
 
                     CurrentPosition = (SignalBuffer.WritePosition) + 1
                     ResponseButton1.Visible = True
@@ -1189,7 +1182,7 @@ Partial Public Class ResponseBox
                 Loop
 
                 CurrentPosition = (SignalBuffer.WritePosition)
-                Do While CurrentPosition >= RateOfResponces * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + sig_dur_total + 0.05))
+                Do While CurrentPosition >= BytesPerFrame * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total + 0.05))
 
                     CurrentPosition = (SignalBuffer.WritePosition)
                     ResponseButton1.BackColor = Color.LightGray
@@ -1201,7 +1194,7 @@ Partial Public Class ResponseBox
                 Loop
 
                 CurrentPosition = (SignalBuffer.WritePosition)
-                Do While CurrentPosition >= ((RateOfResponces * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + 2 * sig_dur_total))
+                Do While CurrentPosition >= ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + 2 * sig_dur_total))
 
                     CurrentPosition = (SignalBuffer.WritePosition)
                     ResponseButton1.BackColor = Color.LightGray
@@ -1297,7 +1290,7 @@ Partial Public Class ResponseBox
 
         ExperimentType = 1
 
-        Dim RateOfResponces As Integer = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
+        Dim BytesPerFrame As Integer = CInt(Int(2 * InitialChoice.SoundCardResolution / 8))
 
 
         If TurnpointNumber < TotalNofTurnpoints Then
@@ -1323,7 +1316,7 @@ Partial Public Class ResponseBox
             Debug.WriteLine("K_Counter = " & K_Counter)
 
             Debug.WriteLine("TurnpointNumber = " & Convert.ToString(TurnpointNumber))
-            Debug.WriteLine("NumberOfCOrrectAnswers = " & NumberOfCOrrectAnswers)
+            Debug.WriteLine("NumberOfCorrectAnswers = " & NumberOfCorrectAnswers)
 
             Debug.WriteLine("TrialNumeber = " & TFS1.TrialNumber)
             Debug.WriteLine("DEV(TrialNumber) =" & TFS1.DEV(TFS1.TrialNumber))
@@ -1363,7 +1356,7 @@ Partial Public Class ResponseBox
                 BreakButton.Enabled = False
 
                 CurrentPosition = (SignalBuffer.WritePosition) + 1
-                Do While CurrentPosition < (RateOfResponces * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
+                Do While CurrentPosition < (BytesPerFrame * SamplingRate * (sig_dur_total + 0.15)) And CurrentPosition > 0
 
                     CurrentPosition = (SignalBuffer.WritePosition) + 1
 
@@ -1378,7 +1371,7 @@ Partial Public Class ResponseBox
                 Loop
 
                 CurrentPosition = (SignalBuffer.WritePosition)
-                Do While CurrentPosition >= RateOfResponces * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + sig_dur_total + 0.05))
+                Do While CurrentPosition >= BytesPerFrame * SamplingRate * (sig_dur_total + 0.05) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total + 0.05))
 
                     CurrentPosition = (SignalBuffer.WritePosition)
                     ResponseButton1.BackColor = Color.LightGray
@@ -1390,7 +1383,7 @@ Partial Public Class ResponseBox
                 Loop
 
                 CurrentPosition = (SignalBuffer.WritePosition)
-                Do While CurrentPosition >= ((RateOfResponces * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((RateOfResponces * SamplingRate) * (isi + 2 * sig_dur_total))
+                Do While CurrentPosition >= ((BytesPerFrame * SamplingRate) * (isi + sig_dur_total)) And CurrentPosition < ((BytesPerFrame * SamplingRate) * (isi + 2 * sig_dur_total))
 
                     CurrentPosition = (SignalBuffer.WritePosition)
                     ResponseButton1.BackColor = Color.LightGray
@@ -1492,8 +1485,8 @@ Partial Public Class ResponseBox
 
                 Answer = "Correct"
                 TFS1.DEV1(TFS1.TrialNumber) = 1.0
-                NumberOfCOrrectAnswers = NumberOfCOrrectAnswers + 1
-                If NumberOfCOrrectAnswers = 2 Then
+                NumberOfCorrectAnswers = NumberOfCorrectAnswers + 1
+                If NumberOfCorrectAnswers = 2 Then
 
                     If Direction = "up" Then
 
@@ -1508,7 +1501,7 @@ Partial Public Class ResponseBox
                         Debug.WriteLine("Turnpoint no. " & Convert.ToString(TurnpointNumber) & " = " & Convert.ToString(TFS1.Turnpoints(TurnpointNumber)))
                         Direction = "down"
 
-                        NumberOfCOrrectAnswers = 0
+                        NumberOfCorrectAnswers = 0
                         TurnpointSetting()
 
                         ' Dividing makes the task harder. Before any turnpoint the step is 1.25^3
@@ -1521,7 +1514,7 @@ Partial Public Class ResponseBox
                         TurnpointSetting()
                         FrequencyDeviation = FrequencyDeviation / StepStep '    SmallStep
 
-                        NumberOfCOrrectAnswers = 0
+                        NumberOfCorrectAnswers = 0
                         Direction = "down"
 
                     End If
@@ -1534,7 +1527,7 @@ Partial Public Class ResponseBox
                 Answer = "Incorrect"
                 ' DEV1 holds 1 for a correct and 0 for an incorrect answer, indexed by the same
                 ' TrialNumber as DEV.
-                TFS1.DEV1(TFS1.TrialNumber) = 1.0 - 1.0
+                TFS1.DEV1(TFS1.TrialNumber) = 0.0
 
                 If Direction = "down" Then
                     TurnpointNumber = TurnpointNumber + 1
@@ -1543,12 +1536,12 @@ Partial Public Class ResponseBox
                     If ExtraCounter < 1 Then
                         GreenSlider()
                     End If
-                    NumberOfCOrrectAnswers = 0
+                    NumberOfCorrectAnswers = 0
 
 
                 End If
 
-                NumberOfCOrrectAnswers = 0
+                NumberOfCorrectAnswers = 0
 
                 Direction = "up"
 
@@ -1573,7 +1566,7 @@ Partial Public Class ResponseBox
                     ' Because of Or True this block runs on every clamp. When the clamp count over
                     ' the whole run reaches MaxNoTurnPointCounter (2), ExtraCounter goes up once.
                     ' With two or more turnpoints, every clamp raises it again.
-                    If TurnpointNumber = 0 <> 0 Or True Then
+                    If TurnpointNumber = 0 Or True Then
 
                         NoTurnPointCounter = NoTurnPointCounter + 1
                         If NoTurnPointCounter = MaxNoTurnPointCounter Then ExtraCounter = ExtraCounter + 1
@@ -1590,7 +1583,7 @@ Partial Public Class ResponseBox
                 If FrequencyDeviation > 0.5 * FundamentalFrequency Then
                     TFS1.OverloadLight()
                     FrequencyDeviation = 0.5 * FundamentalFrequency
-                    If TurnpointNumber = 0 <> 0 Or True Then
+                    If TurnpointNumber = 0 Or True Then
 
                         NoTurnPointCounter = NoTurnPointCounter + 1
                         If NoTurnPointCounter = MaxNoTurnPointCounter Then ExtraCounter = ExtraCounter + 1
@@ -1656,36 +1649,36 @@ Partial Public Class ResponseBox
     ''' </summary>
     Public Function ReadNoiseFile(ByVal NoiseType As String) As Double()
 
-        Dim SmListOfNoisePoints() As Byte
+        Dim NoiseFileBytes() As Byte
         Dim ListOfNoisePoints() As Double
         Dim j, i As Integer
 
         Dim NoiseValue As Double
 
-        ReDim SmListOfNoisePoints(0 To 2 * NumberOfNoiseSamples + 44)
+        ReDim NoiseFileBytes(0 To 2 * NumberOfNoiseSamples + 44)
         ReDim ListOfNoisePoints(0 To NumberOfNoiseSamples)
 
         If NoiseType <> "NONE" Then
             ' The resource replaces the array just sized, so its length drives the loop. It must
             ' hold no more than NumberOfNoiseSamples + 1 samples after the header, or
             ' ListOfNoisePoints is overrun.
-            SmListOfNoisePoints = My.Resources.Resource1.TEN_SPL
+            NoiseFileBytes = My.Resources.Resource1.TEN_SPL
             ' The 44-byte WAV header is skipped; samples are 16-bit little-endian, low byte first.
-            For i = 44 To SmListOfNoisePoints.Length - 1 Step 2
+            For i = 44 To NoiseFileBytes.Length - 1 Step 2
                 j = (i - 44) / 2
                 '  If we use unsigned integers, this will have to change.
-                If SmListOfNoisePoints(i + 1) >= 128 Then
+                If NoiseFileBytes(i + 1) >= 128 Then
                     ' A high byte of 128 or more is negative in two's complement: bytes 16 and 255
                     ' give −1 × 256 + 16 = −240.
-                    NoiseValue = (256 - SmListOfNoisePoints(i + 1)) * -1
+                    NoiseValue = (256 - NoiseFileBytes(i + 1)) * -1
                 Else
-                    NoiseValue = SmListOfNoisePoints(i + 1)
+                    NoiseValue = NoiseFileBytes(i + 1)
                 End If
 
-                ListOfNoisePoints(j) = 256 * NoiseValue + SmListOfNoisePoints(i)
+                ListOfNoisePoints(j) = 256 * NoiseValue + NoiseFileBytes(i)
             Next
         Else
-            For i = 44 To SmListOfNoisePoints.Length - 1 Step 2
+            For i = 44 To NoiseFileBytes.Length - 1 Step 2
 
                 ListOfNoisePoints(j) = 0.0
             Next
