@@ -35,48 +35,47 @@ Public Class DortatecDemo
         If DortatecDemoComboBox.Text = "Sinusoidal tones" Then
             Dim TheFreq As Double = 1800
 
-            Dim SigFirst As Double() = DortatecDemoSigGenSinglePiece(TheFreq)
-
             ' Four tones with three gaps between them; e.g. 0.3 s tones and 0.2 s gaps give 1.8 s.
             ' The value is stored on TFS1, so it is shared outside this form.
             TFS1.sig_dur_total = 4 * TFS1.sig_dur_TFS1 + 3 * TFS1.InnerISI
 
-            Dim Nsig As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
+            Dim NoOfSigPts As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
 
             ' Samples per tone; e.g. 44100 Hz * 0.3 s = 13230. An array declared with an upper
             ' bound holds that many elements plus one, and index 0 is never used.
-            Dim temp As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
-            Dim Sig(temp) As Double
+            Dim NoOfSigTonePts As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
+            Dim Sig(NoOfSigTonePts) As Double
             ' Samples per gap-plus-tone segment; with the same numbers, 44100 * 0.5 = 22050.
-            Dim temp2 As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
-            Dim SigISI(temp2) As Double
-            Dim innerISI As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
+            Dim NoOfSigTonePts_PlusISI As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
+            Dim SigISI(NoOfSigTonePts_PlusISI) As Double
+            Dim NoOfISIsPts As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
 
-            Dim signal(Nsig) As Double
-            Dim signalNull(Nsig) As Double
+            Dim signal(NoOfSigPts) As Double
+            Dim signalNull(NoOfSigPts) As Double
 
             Sig = DortatecDemoSigGenSinglePiece(TheFreq)
-            For j = 1 To temp
+            For j = 1 To NoOfSigTonePts
                 signal(j) = Sig(j)
             Next
 
             For i = 1 To 3
                 Sig = DortatecDemoSigGenSinglePiece(TheFreq)
-                For j = 1 To temp
-                    ' Indices 1 to innerISI of SigISI are never written, so every segment starts
-                    ' with innerISI samples of silence before its tone.
-                    SigISI(j + innerISI) = Sig(j)
+                For j = 1 To NoOfSigTonePts
+                    ' Indices 1 to NoOfISIsPts of SigISI are never written, so every segment starts
+                    ' with NoOfISIsPts samples of silence before its tone.
+                    SigISI(j + NoOfISIsPts) = Sig(j)
                 Next
                 ' Segment i is written after the first tone and the i-1 segments before it. The
-                ' highest index written, temp + 3*temp2 - 1, stays below Nsig because truncating
-                ' each duration on its own never gives more than truncating their sum.
-                For j = CInt(1 * i) To temp2
-                    signal(temp + j + (i - 1) * temp2 - 1) = SigISI(j)
+                ' highest index written, NoOfSigTonePts + 3*NoOfSigTonePts_PlusISI - 1, stays below
+                ' NoOfSigPts because truncating each duration on its own never gives more than
+                ' truncating their sum.
+                For j = i To NoOfSigTonePts_PlusISI
+                    signal(NoOfSigTonePts + j + (i - 1) * NoOfSigTonePts_PlusISI - 1) = SigISI(j)
                 Next
             Next
 
             ' Nothing assigned to a Double is 0, so this channel stays silent.
-            For j = 1 To Nsig
+            For j = 1 To NoOfSigPts
                 signalNull(j) = Nothing
             Next
 
@@ -137,33 +136,33 @@ Public Class DortatecDemo
 
             TFS1.sig_dur_total = 4 * TFS1.sig_dur_TFS1 + 3 * TFS1.InnerISI
 
-            Dim Nsig As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
+            Dim NoOfSigPts As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
 
-            Dim temp As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
-            Dim Sig(temp) As Double
-            Dim temp2 As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
-            Dim SigISI(temp2) As Double
-            Dim innerISI As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
+            Dim NoOfSigTonePts As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
+            Dim Sig(NoOfSigTonePts) As Double
+            Dim NoOfSigTonePts_PlusISI As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
+            Dim SigISI(NoOfSigTonePts_PlusISI) As Double
+            Dim NoOfISIsPts As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
 
-            Dim signal(Nsig) As Double
-            Dim signalNull(Nsig) As Double
+            Dim signal(NoOfSigPts) As Double
+            Dim signalNull(NoOfSigPts) As Double
 
             Sig = DortatecDemoSigGenSinglePieceHarmonic(TheFreq)
-            For j = 1 To temp
+            For j = 1 To NoOfSigTonePts
                 signal(j) = Sig(j)
             Next
 
             For i = 1 To 3
                 Sig = DortatecDemoSigGenSinglePieceHarmonic(TheFreq)
-                For j = 1 To temp
-                    SigISI(j + innerISI) = Sig(j)
+                For j = 1 To NoOfSigTonePts
+                    SigISI(j + NoOfISIsPts) = Sig(j)
                 Next
-                For j = CInt(1 * i) To temp2
-                    signal(temp + j + (i - 1) * temp2 - 1) = SigISI(j)
+                For j = i To NoOfSigTonePts_PlusISI
+                    signal(NoOfSigTonePts + j + (i - 1) * NoOfSigTonePts_PlusISI - 1) = SigISI(j)
                 Next
             Next
 
-            For j = 1 To Nsig
+            For j = 1 To NoOfSigPts
                 signalNull(j) = Nothing
             Next
 
@@ -221,19 +220,19 @@ Public Class DortatecDemo
 
             TFS1.sig_dur_total = 4 * TFS1.sig_dur_TFS1 + 3 * TFS1.InnerISI
 
-            Dim Nsig As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
+            Dim NoOfSigPts As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
 
-            Dim temp As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
-            Dim Sig(temp) As Double
-            Dim temp2 As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
-            Dim SigISI(temp2) As Double
-            Dim innerISI As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
+            Dim NoOfSigTonePts As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
+            Dim Sig(NoOfSigTonePts) As Double
+            Dim NoOfSigTonePts_PlusISI As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
+            Dim SigISI(NoOfSigTonePts_PlusISI) As Double
+            Dim NoOfISIsPts As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
 
-            Dim signal(Nsig) As Double
-            Dim signalNull(Nsig) As Double
+            Dim signal(NoOfSigPts) As Double
+            Dim signalNull(NoOfSigPts) As Double
 
             Sig = DortatecDemoSigGenSinglePiece(TheFreqMinuSD)
-            For j = 1 To temp
+            For j = 1 To NoOfSigTonePts
                 signal(j) = Sig(j)
             Next
 
@@ -245,15 +244,15 @@ Public Class DortatecDemo
                 Else
                     Sig = DortatecDemoSigGenSinglePiece(TheFreqPlusSD)
                 End If
-                For j = 1 To temp
-                    SigISI(j + innerISI) = Sig(j)
+                For j = 1 To NoOfSigTonePts
+                    SigISI(j + NoOfISIsPts) = Sig(j)
                 Next
-                For j = CInt(1 * i) To temp2
-                    signal(temp + j + (i - 1) * temp2 - 1) = SigISI(j)
+                For j = i To NoOfSigTonePts_PlusISI
+                    signal(NoOfSigTonePts + j + (i - 1) * NoOfSigTonePts_PlusISI - 1) = SigISI(j)
                 Next
             Next
 
-            For j = 1 To Nsig
+            For j = 1 To NoOfSigPts
                 signalNull(j) = Nothing
             Next
 
@@ -304,19 +303,19 @@ Public Class DortatecDemo
 
             TFS1.sig_dur_total = 4 * TFS1.sig_dur_TFS1 + 3 * TFS1.InnerISI
 
-            Dim Nsig As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
+            Dim NoOfSigPts As Integer = Int(InitialChoice.SamplingRate * TFS1.sig_dur_total)
 
-            Dim temp As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
-            Dim Sig(temp) As Double
-            Dim temp2 As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
-            Dim SigISI(temp2) As Double
-            Dim innerISI As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
+            Dim NoOfSigTonePts As Integer = Int(TFS1.sig_dur_TFS1 * InitialChoice.SamplingRate)
+            Dim Sig(NoOfSigTonePts) As Double
+            Dim NoOfSigTonePts_PlusISI As Integer = Int(InitialChoice.SamplingRate * (TFS1.sig_dur_TFS1 + TFS1.InnerISI))
+            Dim SigISI(NoOfSigTonePts_PlusISI) As Double
+            Dim NoOfISIsPts As Integer = Int(InitialChoice.SamplingRate * TFS1.InnerISI)
 
-            Dim signal(Nsig) As Double
-            Dim signalNull(Nsig) As Double
+            Dim signal(NoOfSigPts) As Double
+            Dim signalNull(NoOfSigPts) As Double
 
             Sig = DortatecDemoSigGenSinglePieceHarmonic(TheFreqMinuSD)
-            For j = 1 To temp
+            For j = 1 To NoOfSigTonePts
                 signal(j) = Sig(j)
             Next
 
@@ -326,15 +325,15 @@ Public Class DortatecDemo
                 Else
                     Sig = DortatecDemoSigGenSinglePieceHarmonic(TheFreqPlusSD)
                 End If
-                For j = 1 To temp
-                    SigISI(j + innerISI) = Sig(j)
+                For j = 1 To NoOfSigTonePts
+                    SigISI(j + NoOfISIsPts) = Sig(j)
                 Next
-                For j = CInt(1 * i) To temp2
-                    signal(temp + j + (i - 1) * temp2 - 1) = SigISI(j)
+                For j = i To NoOfSigTonePts_PlusISI
+                    signal(NoOfSigTonePts + j + (i - 1) * NoOfSigTonePts_PlusISI - 1) = SigISI(j)
                 Next
             Next
 
-            For j = 1 To Nsig
+            For j = 1 To NoOfSigPts
                 signalNull(j) = Nothing
             Next
 
@@ -387,7 +386,7 @@ Public Class DortatecDemo
     ''' index 1. RMS is set to UZero * 10^(70/20), about 3162 times UZero, which is 70 dB above it.
     ''' </summary>
     Private Function DortatecDemoSigGenSinglePiece(ByVal DortatecDemoSineFreqency) As Double()
-        Dim DefaultRamp As Double = 70
+        Dim DefaultLevel As Double = 70
 
         Dim Sig(Int(InitialChoice.SamplingRate * TFS1.sig_dur_TFS1)) As Double
         For i = 1 To Sig.Length - 1
@@ -398,7 +397,7 @@ Public Class DortatecDemo
         Sig = ExtraFunctions.Hanning(InitialChoice.SamplingRate, Sig, TFS1.TFS1Ramps)
 
         'Calibration
-        Sig = ExtraFunctions.Normalize_RMS(Sig, InitialChoice.UZero * 10 ^ (70 / 20))
+        Sig = ExtraFunctions.Normalize_RMS(Sig, InitialChoice.UZero * 10 ^ (DefaultLevel / 20))
 
         'Return
         Return Sig
@@ -409,7 +408,7 @@ Public Class DortatecDemo
     ''' normalisation then gives the complex the same level as a single pure tone.
     ''' </summary>
     Private Function DortatecDemoSigGenSinglePieceHarmonic(ByVal DortatecDemoSineFreqency) As Double()
-        Dim DefaultRamp As Double = 70
+        Dim DefaultLevel As Double = 70
 
         Dim Sig(Int(InitialChoice.SamplingRate * TFS1.sig_dur_TFS1)) As Double
         For i = 1 To Sig.Length - 1
@@ -420,7 +419,7 @@ Public Class DortatecDemo
         Sig = ExtraFunctions.Hanning(InitialChoice.SamplingRate, Sig, TFS1.TFS1Ramps)
 
         'Calibration
-        Sig = ExtraFunctions.Normalize_RMS(Sig, InitialChoice.UZero * 10 ^ (70 / 20))
+        Sig = ExtraFunctions.Normalize_RMS(Sig, InitialChoice.UZero * 10 ^ (DefaultLevel / 20))
 
         'Return
         Return Sig
