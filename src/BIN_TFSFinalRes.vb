@@ -15,7 +15,7 @@ Public Class BIN_TFSFinalRes
     Public Shared JPEG_Name As String
     Public Shared JPEG_Name_INFO As String
 
-    Private Sub TFS1FinalRes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BIN_TFSFinalRes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The main form is made visible as soon as the result screen loads.
         BIN_MAIN.Visible = True
@@ -182,15 +182,12 @@ Public Class BIN_TFSFinalRes
         Dim currentDirArray As System.IO.FileInfo() = _
         currentDir.GetFiles(BIN_MAIN.Subject + "_" + dd + mm + yy & "_*.out")
 
-        For Each aFile As System.IO.FileInfo In currentDirArray
-        Next
-
         ' The run number is the count of today's .out files for this client plus one. With three
         ' earlier runs today, the new file ends in _4.out.
         BIN_Name = BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
         ' Full path of the picture file: it sits in the client folder and uses the same run number
         ' as the .out file.
-        JPEG_Name = System.Convert.ToString(System.IO.Directory.GetCurrentDirectory()) + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
+        JPEG_Name = System.IO.Directory.GetCurrentDirectory() + "\" + BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".jpg"
 
         '
         'NAME OF OUTPUT FILE INSERTED IN THE INFORMATION BOX
@@ -348,9 +345,6 @@ Public Class BIN_TFSFinalRes
         Dim currentDirArray As System.IO.FileInfo() = _
         currentDir.GetFiles(BIN_MAIN.Subject + "_" + dd + mm + yy & "_*.out")
 
-        For Each aFile As System.IO.FileInfo In currentDirArray
-        Next
-
         BIN_Name = BIN_MAIN.Subject + "_" + dd + mm + yy + "_" + System.Convert.ToString(currentDirArray.Length + 1) + ".out"
 
         '
@@ -425,20 +419,20 @@ Public Class BIN_TFSFinalRes
         ' The main form is hidden as well as this one, so only the plot window stays on screen.
         BIN_MAIN.Enabled = True
         BIN_MAIN.Hide()
-        Dim OneMoreForm1 As BIN_TFSPlot
-        OneMoreForm1 = New BIN_TFSPlot
+        Dim Plot As BIN_TFSPlot
+        Plot = New BIN_TFSPlot
         Me.Hide()
-        OneMoreForm1.Show()
+        Plot.Show()
 
     End Sub
 
 
     Private Sub BackToTFS1Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackToTFS1Button.Click
 
-        Dim NumLock_value As String = InitialChoice.ApplicationRootDir + "\numlock.exe"
+        Dim fname As String = InitialChoice.ApplicationRootDir + "\numlock.exe"
         ' Process.Start throws if numlock.exe is missing from the application root, and the main
         ' window is then not restored.
-        System.Diagnostics.Process.Start(NumLock_value, "off")
+        System.Diagnostics.Process.Start(fname, "off")
 
         If InitialChoice.BINPracticingButtonPressed Then
 
@@ -457,7 +451,7 @@ Public Class BIN_TFSFinalRes
             ' The run's values are written back into the main form's boxes, so the next run starts
             ' from the same settings.
             BIN_MAIN.ToneFrequencyTextBox.Text = System.Convert.ToString(BIN_MAIN.ToneFrequency)
-            BIN_MAIN.SubjectTextBox.Text = System.Convert.ToString(BIN_MAIN.Subject)
+            BIN_MAIN.SubjectTextBox.Text = BIN_MAIN.Subject
             BIN_MAIN.SignalLevelInLeftEarTextBox.Text = System.Convert.ToString(BIN_MAIN.SignalLevelInLeftEar)
             BIN_MAIN.SignalLevelInRightEarTextBox.Text = System.Convert.ToString(BIN_MAIN.SignalLevelInRightEar)
             BIN_MAIN.StimulusDurationTextBox.Text = System.Convert.ToString(BIN_MAIN.sig_dur_TFS_LF)
@@ -488,29 +482,27 @@ Public Class BIN_TFSFinalRes
             BIN_MAIN.Refresh()
 
             'FOR MULTI RUN EXPERIMENT
-            Dim RunSisplayInNewWindowBoxText As Integer
-            If True Then
+            Dim RunsLeft As Integer
 
-                ' Runs left = total runs minus the current run number. At 0 the series ends: Start
-                ' and Load are disabled and MultiRunExperiment is cleared, so later saves set the
-                ' saved flag to False. Negative values change no text.
-                RunSisplayInNewWindowBoxText = BIN_MAIN.TotalNumberOfRuns - BIN_MAIN.RunNumber 'number of odstatnich Run
-                If BIN_MAIN.MultiRunExperiment Then
+            ' Runs left = total runs minus the current run number. At 0 the series ends: Start
+            ' and Load are disabled and MultiRunExperiment is cleared, so later saves set the
+            ' saved flag to False. Negative values change no text.
+            RunsLeft = BIN_MAIN.TotalNumberOfRuns - BIN_MAIN.RunNumber 'number of odstatnich Run
+            If BIN_MAIN.MultiRunExperiment Then
 
-                    If RunSisplayInNewWindowBoxText > 1 Then BIN_MAIN.RunNumberTextBox.Text = RunSisplayInNewWindowBoxText & " runs to go"
-                    If RunSisplayInNewWindowBoxText = 1 Then BIN_MAIN.RunNumberTextBox.Text = RunSisplayInNewWindowBoxText & " run to go"
-                    If RunSisplayInNewWindowBoxText = 0 Then
-                        BIN_MAIN.RunNumberTextBox.Text = "All done"
-                        BIN_MAIN.StartButton.Enabled = False
-                        BIN_MAIN.LoadINputDataButton.Enabled = False
-                        BIN_MAIN.MultiRunExperiment = False
-                    End If
-
+                If RunsLeft > 1 Then BIN_MAIN.RunNumberTextBox.Text = RunsLeft & " runs to go"
+                If RunsLeft = 1 Then BIN_MAIN.RunNumberTextBox.Text = RunsLeft & " run to go"
+                If RunsLeft = 0 Then
+                    BIN_MAIN.RunNumberTextBox.Text = "All done"
+                    BIN_MAIN.StartButton.Enabled = False
+                    BIN_MAIN.LoadINputDataButton.Enabled = False
+                    BIN_MAIN.MultiRunExperiment = False
                 End If
 
-                BIN_MAIN.Refresh()
-
             End If
+
+            BIN_MAIN.Refresh()
+
         End If
 
         Me.Hide()
