@@ -7,19 +7,19 @@ Public Class BIN_TFSPlot
 
     Const CR = ControlChars.CrLf
 
-    Public TimeOfBINFigurecleation As String
+    Public TimeOfBINFigureCreation As String
 
     Private Sub BIN_TFSPlot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 
         ' Captured once at load, so every redraw shows the same time. Time parts are not
         ' zero-padded, so 9:05:03 prints as 9:5:3.
-        TimeOfBINFigurecleation = (Date.Now.Date & "  " & _
+        TimeOfBINFigureCreation = (Date.Now.Date & "  " & _
             ( _
             Date.Now.Hour & ":" & _
             Date.Now.Minute & ":" & _
             Date.Now.Second _
-            )).ToString
+            ))
 
     End Sub
 
@@ -41,7 +41,7 @@ Public Class BIN_TFSPlot
 
         BIN_MAIN.Show() 'These State properties do not work unless you do a .show
         BIN_MAIN.ToneFrequencyTextBox.Text = Convert.ToString(BIN_MAIN.ToneFrequency)
-        BIN_MAIN.SubjectTextBox.Text = Convert.ToString(BIN_MAIN.Subject)
+        BIN_MAIN.SubjectTextBox.Text = BIN_MAIN.Subject
         BIN_MAIN.SignalLevelInLeftEarTextBox.Text = Convert.ToString(BIN_MAIN.SignalLevelInLeftEar)
         BIN_MAIN.SignalLevelInRightEarTextBox.Text = Convert.ToString(BIN_MAIN.SignalLevelInRightEar)
         BIN_MAIN.StimulusDurationTextBox.Text = Convert.ToString(BIN_MAIN.sig_dur_TFS_LF)
@@ -66,16 +66,16 @@ Public Class BIN_TFSPlot
         BIN_MAIN.Enabled = True
         BIN_MAIN.Refresh()
         ' Runs still left. At 0 the multi-run series ends and Start and Load are disabled.
-        Dim R As Integer = BIN_MAIN.TotalNumberOfRuns - BIN_MAIN.RunNumber
+        Dim RunsLeft As Integer = BIN_MAIN.TotalNumberOfRuns - BIN_MAIN.RunNumber
         If BIN_MAIN.MultiRunExperiment = True Then
-            If R > 1 Then
-                BIN_MAIN.RunNumberTextBox.Text = R & " runs to go"
+            If RunsLeft > 1 Then
+                BIN_MAIN.RunNumberTextBox.Text = RunsLeft & " runs to go"
             End If
-            If R = 1 Then
-                BIN_MAIN.RunNumberTextBox.Text = R & " run to go"
+            If RunsLeft = 1 Then
+                BIN_MAIN.RunNumberTextBox.Text = RunsLeft & " run to go"
             End If
 
-            If R = 0 Then
+            If RunsLeft = 0 Then
                 BIN_MAIN.RunNumberTextBox.Text = "All done"
                 BIN_MAIN.StartButton.Enabled = False
                 BIN_MAIN.LoadINputDataButton.Enabled = False
@@ -88,10 +88,10 @@ Public Class BIN_TFSPlot
         BIN_MAIN.Refresh()
         Me.Hide()
 
-        Dim filepath As String
-        filepath = InitialChoice.ApplicationRootDir & "\numlock.exe"
+        Dim fname As String
+        fname = InitialChoice.ApplicationRootDir & "\numlock.exe"
         ' Process.Start returns without waiting and throws if the file is missing.
-        Call Process.Start(filepath, "off")
+        Call Process.Start(fname, "off")
 
         TFS1.Refresh()
         Me.Hide()
@@ -102,7 +102,6 @@ Public Class BIN_TFSPlot
 
     Sub plot()
 
-        Dim j As Integer
         ' Only trials after the initial pairs are plotted. Entry i of y holds DEV(i +
         ' InitialPairs).
         Dim PA As Integer = BIN_MAIN.TrialNumber - BIN_ResponseBox.InitialPairs
@@ -123,9 +122,8 @@ Public Class BIN_TFSPlot
 
         ' Horizontal pixels per trial across the 750 px plot width. PA=16 gives 750/15 = 50. PA
         ' must be at least 2, or this divides by zero.
-        Dim howmuchpairs As Integer = CInt((MarginRight - MarginLeft) / (PA - 1))
-        Dim Max, Min, MINN As Double
-        Dim Spacing As Integer
+        Dim PixelsPerTrial As Integer = CInt((MarginRight - MarginLeft) / (PA - 1))
+        Dim Max, Min As Double
 
         For i = 1 To PA
             y(i) = BIN_MAIN.DEV(i + BIN_ResponseBox.InitialPairs)
@@ -134,7 +132,6 @@ Public Class BIN_TFSPlot
         Min = ExtraFunctions.FindMin(y)
         Max = ExtraFunctions.FindMax(y)
         Level = Min
-        Spacing = CInt(450 / (j + 1))
 
         ' The Y-axes.
         Call MyLine(100, 200, 100, 600, Color.Blue)
@@ -143,15 +140,15 @@ Public Class BIN_TFSPlot
         ' at 0, one step left of the first point.
         If PA > 30 Then
             For i = 0 To PA Step 2
-                Call MyLine(150 + (i - 1) * howmuchpairs, 597, 150 + (i - 1) * howmuchpairs, 603, Color.Blue)
+                Call MyLine(150 + (i - 1) * PixelsPerTrial, 597, 150 + (i - 1) * PixelsPerTrial, 603, Color.Blue)
 
-                Call DrawString(Convert.ToString(i), Font, Br, 143 + (i - 1) * howmuchpairs, 610)
+                Call DrawString(Convert.ToString(i), Font, Br, 143 + (i - 1) * PixelsPerTrial, 610)
             Next
         Else
             For i = 1 To PA
-                Call MyLine(150 + (i - 1) * howmuchpairs, 597, 150 + (i - 1) * howmuchpairs, 603, Color.Blue)
+                Call MyLine(150 + (i - 1) * PixelsPerTrial, 597, 150 + (i - 1) * PixelsPerTrial, 603, Color.Blue)
 
-                Call DrawString(Convert.ToString(i), Font, Br, 143 + (i - 1) * howmuchpairs, 610)
+                Call DrawString(Convert.ToString(i), Font, Br, 143 + (i - 1) * PixelsPerTrial, 610)
             Next
         End If
 
@@ -208,7 +205,6 @@ Public Class BIN_TFSPlot
             End If
         End If
 
-        MINN = ExtraFunctions.FindMin(y)
         delta = 6
 
         If InitialChoice.BINPracticingButtonPressed = True Then
@@ -216,12 +212,12 @@ Public Class BIN_TFSPlot
                 YY = F * (y(i) - Min)
                 ' A value of 1 in DEV1 draws a lime cross. Any other value draws only a red bar.
                 If BIN_MAIN.DEV1(i + BIN_ResponseBox.InitialPairs) = 1 Then
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs - delta, CInt(550 - YY), 150 + (i - 1) * howmuchpairs + delta, CInt(550 - YY), Color.Lime)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial - delta, CInt(550 - YY), 150 + (i - 1) * PixelsPerTrial + delta, CInt(550 - YY), Color.Lime)
 
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs, CInt(550 - YY - delta), 150 + (i - 1) * howmuchpairs, CInt(550 - YY + delta), Color.Lime)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial, CInt(550 - YY - delta), 150 + (i - 1) * PixelsPerTrial, CInt(550 - YY + delta), Color.Lime)
 
                 Else
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs - delta, CInt(550 - YY), 150 + (i - 1) * howmuchpairs + delta, CInt(550 - YY), Color.Red)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial - delta, CInt(550 - YY), 150 + (i - 1) * PixelsPerTrial + delta, CInt(550 - YY), Color.Red)
 
                 End If
             Next
@@ -230,19 +226,19 @@ Public Class BIN_TFSPlot
             For i = 1 To PA
                 YY = F * (Math.Log(y(i)) - Math.Log(Min))
                 If BIN_MAIN.DEV1(i + BIN_ResponseBox.InitialPairs) = 1 Then
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs - delta, CInt(550 - YY), 150 + (i - 1) * howmuchpairs + delta, CInt(550 - YY), Color.Lime)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial - delta, CInt(550 - YY), 150 + (i - 1) * PixelsPerTrial + delta, CInt(550 - YY), Color.Lime)
 
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs, CInt(550 - YY - delta), 150 + (i - 1) * howmuchpairs, CInt(550 - YY + delta), Color.Lime)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial, CInt(550 - YY - delta), 150 + (i - 1) * PixelsPerTrial, CInt(550 - YY + delta), Color.Lime)
 
                 Else
-                    Call MyLine_Thick(150 + (i - 1) * howmuchpairs - delta, CInt(550 - YY), 150 + (i - 1) * howmuchpairs + delta, CInt(550 - YY), Color.Red)
+                    Call MyLine_Thick(150 + (i - 1) * PixelsPerTrial - delta, CInt(550 - YY), 150 + (i - 1) * PixelsPerTrial + delta, CInt(550 - YY), Color.Red)
 
                 End If
             Next
         End If
 
 
-        Call DrawString("TFS BIN result at :   " & TimeOfBINFigurecleation, FontXY, Br, 20, 10)
+        Call DrawString("TFS BIN result at :   " & TimeOfBINFigureCreation, FontXY, Br, 20, 10)
         Call DrawString("Client name :", FontXY, Br, 20, 40)
         Call DrawString(BIN_MAIN.Subject, FontXY, Br, 250, 40)
 
@@ -321,30 +317,26 @@ Public Class BIN_TFSPlot
 
     End Sub
 
-    Sub DrawString(ByVal xxx As String, ByVal Font As Font, ByVal Br As Brush, ByVal x As Integer, ByVal y As Integer)
+    Sub DrawString(ByVal Caption As String, ByVal Font As Font, ByVal Br As Brush, ByVal x As Integer, ByVal y As Integer)
 
         Dim g As Graphics
         g = Me.CreateGraphics()
-        Dim drawBrush As New SolidBrush(Color.Black)
         Dim StringStyle As New StringFormat
-        g.DrawString(xxx, Font, Br, x, y, StringStyle)
+        g.DrawString(Caption, Font, Br, x, y, StringStyle)
         g.Dispose()
-        drawBrush.Dispose()
         StringStyle.Dispose()
 
     End Sub
 
-    Sub DrawString90(ByVal xxx As String, ByVal Font As Font, ByVal Br As Brush, ByVal x As Integer, ByVal y As Integer)
+    Sub DrawString90(ByVal Caption As String, ByVal Font As Font, ByVal Br As Brush, ByVal x As Integer, ByVal y As Integer)
 
         Dim g As Graphics
         g = Me.CreateGraphics()
-        Dim drawBrush As New SolidBrush(Color.Black)
         Dim StringStyle As New StringFormat
         ' Rotation is about the client-area origin, so x and y are given in the rotated frame.
         g.RotateTransform(-90)
-        g.DrawString(xxx, Font, Br, x, y, StringStyle)
+        g.DrawString(Caption, Font, Br, x, y, StringStyle)
         g.Dispose()
-        drawBrush.Dispose()
         StringStyle.Dispose()
 
     End Sub
@@ -356,15 +348,12 @@ Public Class BIN_TFSPlot
     Function SavePresentFormAreaOnly(ByVal x As Integer, ByVal y As Integer, ByVal Size As Size, ByVal PathAndFileName As String) As Boolean
         'This Function saves the screen area of the present figure as a JPEG file
 
-        Dim g As Graphics
-        g = Me.CreateGraphics()
         Dim bitMap As New Bitmap(Size.Width, Size.Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         Dim g2 As Graphics = Graphics.FromImage(bitMap)
         g2.CopyFromScreen(x, y, 0, 0, Size, CopyPixelOperation.SourceCopy)
         bitMap.Save(PathAndFileName.Replace("\"c, Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         g2.Dispose()
         bitMap.Dispose()
-        g.Dispose()
 
         Return True
 
@@ -381,7 +370,7 @@ Public Class BIN_TFSPlot
         SavePresentFormAreaOnly(Me.Location.X, Me.Location.Y, Me.Size, BIN_TFSFinalRes.JPEG_Name)
 
 
-        Label1.Text = Convert.ToString(BIN_TFSFinalRes.JPEG_Name_INFO)
+        Label1.Text = BIN_TFSFinalRes.JPEG_Name_INFO
         Label1.Visible = True
 
     End Sub
@@ -391,15 +380,6 @@ Public Class BIN_TFSPlot
     ''' Graphics is not used.
     ''' </summary>
     Private Sub BIN_TFSPlot_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim PA As Integer = BIN_MAIN.TrialNumber - BIN_ResponseBox.InitialPairs
-
-        Dim y(PA) As Double
-        Dim X As Integer
-
-        For X = 1 To PA
-            y(X) = BIN_MAIN.DEV(X + BIN_ResponseBox.InitialPairs)
-        Next
-
         plot()
     End Sub
 
