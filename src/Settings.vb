@@ -23,34 +23,29 @@ Public Class Settings
         ' *************  this part displays avalable MS Access data bases
 
         Dim i As Integer
-        Dim aStringArray As String()
+        Dim PathParts As String()
         Dim DB_filenames As String()
 
-        Dim s2 As String
-        Dim ss As String
 
         ' File.Create and the DataBase.txt writes use the current directory, so they depend on
         ' this call.
         Directory.SetCurrentDirectory(InitialChoice.ApplicationRootDir)
         DB_filenames = Directory.GetFiles(Directory.GetCurrentDirectory, "*.mdb")
 
-        s2 = ""
-
         For i = 0 To (DB_filenames.Length - 1)
 
             ' Keeps only the text after the last directory separator, e.g. "dir\x.mdb" gives "x.mdb".
-            aStringArray = Split(DB_filenames(i), Path.DirectorySeparatorChar, -1)
-            Console.WriteLine(aStringArray(aStringArray.Length - 1))
-            DBComboBox.Items.Add(Trim(aStringArray(aStringArray.Length - 1)))
+            PathParts = Split(DB_filenames(i), Path.DirectorySeparatorChar, -1)
+            Console.WriteLine(PathParts(PathParts.Length - 1))
+            DBComboBox.Items.Add(Trim(PathParts(PathParts.Length - 1)))
 
 
         Next i
-        DBComboBox.Text = InitialChoice.DataBaseFileName.ToString()
+        DBComboBox.Text = InitialChoice.DataBaseFileName
 
         DBComboBox.SelectedItem = InitialChoice.DataBaseFileName
-        ss = "new file"
         ' Added after the file names, so "new file" is always the last item.
-        DBComboBox.Items.Add(ss)
+        DBComboBox.Items.Add("new file")
 
         BackButton.Select()
 
@@ -63,9 +58,9 @@ Public Class Settings
         Else
 
             If System.IO.File.Exists(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt") = True Then
-                Dim textstream As String
-                textstream = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt")
-                HeadphonesEmitsTextBox.Text = Convert.ToDouble(textstream).ToString()
+                Dim SavedValue As String
+                SavedValue = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt")
+                HeadphonesEmitsTextBox.Text = Convert.ToDouble(SavedValue).ToString()
 
            
             Else
@@ -127,21 +122,21 @@ Public Class Settings
     Public Sub NewDBFilenameTextBox_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles NewDBFilenameTextBox.MouseLeave
 
 
-        Dim s1 As String
-        Dim newmdbFile As String
-        Dim sArray As String()
+        Dim NewName As String
+        Dim ListedFile As String
+        Dim NameParts As String()
 
         Dim fs As FileStream
         Dim i As Integer
 
         SettingsHelpLabel.Text = ""
-        s1 = ""
+        NewName = ""
         ' Nothing happens until the box text has changed at least once; moving the mouse out of
         ' the box is what commits the name.
         If NewDBFilenameTextChanged = True Then
             Try
-                s1 = NewDBFilenameTextBox.Text
-                If s1.Length = 0 Then
+                NewName = NewDBFilenameTextBox.Text
+                If NewName.Length = 0 Then
                     ' Throws on purpose so that an empty name lands in the Catch below, which
                     ' clears the box and shows the warning.
                     Convert.ToDouble(" ")
@@ -150,11 +145,11 @@ Public Class Settings
 
                 ' check if such name already exists
 
-                newmdbFile = ""
+                ListedFile = ""
                 For i = 0 To (DBComboBox.Items.Count - 1)
 
-                    newmdbFile = DBComboBox.Items(i)
-                    If String.Compare(s1 + ".mdb", newmdbFile, True) = 0 Or String.Compare(s1, newmdbFile, True) = 0 Then
+                    ListedFile = DBComboBox.Items(i)
+                    If String.Compare(NewName + ".mdb", ListedFile, True) = 0 Or String.Compare(NewName, ListedFile, True) = 0 Then
                         ' Same deliberate throw: a name that matches a listed file, as typed or
                         ' once ".mdb" is appended and in any letter case, is rejected through the
                         ' Catch.
@@ -166,34 +161,34 @@ Public Class Settings
                 ' check if such name already exists
 
 
-                sArray = Split(s1, ".")
+                NameParts = Split(NewName, ".")
 
                 ' Appends ".mdb" unless the last dot-separated part is exactly "mdb": "results"
                 ' becomes "results.mdb", "results.mdb" stays, and "a.MDB" becomes "a.MDB.mdb".
-                If sArray.Length < 2 OrElse sArray(sArray.Length - 1) <> "mdb" Then
+                If NameParts.Length < 2 OrElse NameParts(NameParts.Length - 1) <> "mdb" Then
 
-                    s1 = s1 + ".mdb"
+                    NewName = NewName + ".mdb"
 
                 End If
 
                 ' Creating and deleting an empty file checks that the name is a legal, writable
                 ' path, and any failure goes to the Catch. The path is relative, so it lands in
                 ' the current directory set in Settings_Load.
-                fs = System.IO.File.Create(s1)
+                fs = System.IO.File.Create(NewName)
                 fs.Close()
-                File.Delete(s1)
+                File.Delete(NewName)
                 ' The database is made before the name is listed or saved, so a failure here
                 ' leaves the screen as it was for another try.
-                InitialChoice.NewDataBaseFulLocalization = InitialChoice.ApplicationRootDir + "\" + s1
+                InitialChoice.NewDataBaseFulLocalization = InitialChoice.ApplicationRootDir + "\" + NewName
                 TFS_ACCESS.AccessDataBaseCreation()
                 NewDBFilenameTextBox.Visible = False
                 NewDBFilenameLabel.Visible = False
-                DBComboBox.Items.Add(s1)
-                DBComboBox.SelectedItem = s1
-                DBComboBox.Text = s1
+                DBComboBox.Items.Add(NewName)
+                DBComboBox.SelectedItem = NewName
+                DBComboBox.Text = NewName
 
 
-                InitialChoice.DataBaseFileName = s1
+                InitialChoice.DataBaseFileName = NewName
                 Dim lines(1) As String
                 lines(0) = InitialChoice.DataBaseFileName
                 File.WriteAllLines(Directory.GetCurrentDirectory + "\" + "DataBase.txt", lines)
@@ -255,12 +250,12 @@ Public Class Settings
             InitialChoice.HeadphonesEmits = Convert.ToDouble(HeadphonesEmitsTextBox.Text)
             ' Values outside 0 to 150 dB SPL are kept only if the user confirms them.
             If InitialChoice.HeadphonesEmits < 0.0 Or InitialChoice.HeadphonesEmits > 150.0 Then
-                Dim dec_rev As MsgBoxResult
-                dec_rev = MsgBox("Headphones Emits = " + HeadphonesEmitsTextBox.Text + "dB SPL ???", MsgBoxStyle.YesNo, "TFS TESTS warning message")
+                Dim Confirmation As MsgBoxResult
+                Confirmation = MsgBox("Headphones Emits = " + HeadphonesEmitsTextBox.Text + "dB SPL ???", MsgBoxStyle.YesNo, "TFS TESTS warning message")
 
                 ' Answering No clears the box and jumps to the comparison, where the empty text
                 ' fails to convert and the numeric warning appears.
-                If dec_rev = MsgBoxResult.No Then
+                If Confirmation = MsgBoxResult.No Then
                     HeadphonesEmitsTextBox.Text = ""
                     GoTo 1000
                 End If
@@ -279,19 +274,19 @@ Public Class Settings
 1000:
 
         Try
-            Dim textstream As String = ""
+            Dim SavedValue As String = ""
             If System.IO.File.Exists(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt") = True Then
-                textstream = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt")
+                SavedValue = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Headphones.txt")
             End If
 
             ' Compares with Headphones.txt. If the file is missing, the empty string fails to
             ' convert and the message below is shown. A mismatch disables Back and marks the value
             ' changed, and that flag is not cleared here.
-            If Convert.ToDouble(HeadphonesEmitsTextBox.Text) <> Convert.ToDouble(textstream) Then
+            If Convert.ToDouble(HeadphonesEmitsTextBox.Text) <> Convert.ToDouble(SavedValue) Then
                 BackButton.Enabled = False
                 InitialChoice.HeadphonesEmitsHasChanged = True
             End If
-            If Convert.ToDouble(HeadphonesEmitsTextBox.Text) = Convert.ToDouble(textstream) Then
+            If Convert.ToDouble(HeadphonesEmitsTextBox.Text) = Convert.ToDouble(SavedValue) Then
                 BackButton.Enabled = True
             End If
 
@@ -318,10 +313,10 @@ Public Class Settings
             ' Values outside 0 to 10 V rms are kept only if confirmed; No clears the box as in the
             ' headphone handler.
             If InitialChoice.Voltage < 0.0 Or InitialChoice.Voltage > 10.0 Then
-                Dim dec_rev As MsgBoxResult
-                dec_rev = MsgBox("Is the enterd voltage of " + VoltageTextBox.Text + " V rms correct ?", MsgBoxStyle.YesNo, "TFS TESTS warning message")
+                Dim Confirmation As MsgBoxResult
+                Confirmation = MsgBox("Is the enterd voltage of " + VoltageTextBox.Text + " V rms correct ?", MsgBoxStyle.YesNo, "TFS TESTS warning message")
 
-                If dec_rev = MsgBoxResult.No Then
+                If Confirmation = MsgBoxResult.No Then
                     VoltageTextBox.Text = ""
                     GoTo 1000
                 End If
@@ -336,17 +331,17 @@ Public Class Settings
 1000:
 
         Try
-            Dim textstream As String = ""
+            Dim SavedValue As String = ""
             If System.IO.File.Exists(InitialChoice.ApplicationRootDir + "\" + "Voltage.txt") = True Then
-                textstream = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Voltage.txt")
+                SavedValue = System.IO.File.ReadAllText(InitialChoice.ApplicationRootDir + "\" + "Voltage.txt")
             End If
             ' Same comparison against Voltage.txt, with the same effects on Back and on
             ' VoltageHasChanged.
-            If Convert.ToDouble(VoltageTextBox.Text) <> Convert.ToDouble(textstream) Then
+            If Convert.ToDouble(VoltageTextBox.Text) <> Convert.ToDouble(SavedValue) Then
                 BackButton.Enabled = False
                 InitialChoice.VoltageHasChanged = True
             End If
-            If Convert.ToDouble(VoltageTextBox.Text) = Convert.ToDouble(textstream) Then
+            If Convert.ToDouble(VoltageTextBox.Text) = Convert.ToDouble(SavedValue) Then
                 BackButton.Enabled = True
             End If
 
